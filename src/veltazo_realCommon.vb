@@ -1119,6 +1119,13 @@ frr1:
     Public myOK As Integer
     Public myOKb As Boolean
 
+    ' error reports: routine and place, the text after Err.Description, the buttons and the answer
+    Public myRoutine As String
+    Public BugPlace As String
+    Public myErrPr As String
+    Public myBTN As MsgBoxStyle = MsgBoxStyle.AbortRetryIgnore
+    Public theAns As MsgBoxResult
+
     Public sFRMtoTerminate As String
     Public oFRMtoTerminate As Object
     Public fFRMtoTerminate As Form
