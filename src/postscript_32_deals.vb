@@ -254,7 +254,7 @@ Public Class postscript_32_deals
                     VB32DE_POS.sFileBody = VB32DE_POS.sFileWEB.Substring(0, (nextstop - 1))
 
                     nextstop = InStrRev(VB32DE_POS.sFileBody, "\")
-                    VB32DE_POS.sFileBody = VB32DE_POS.sFileBody.Substring(nextstop - 1, Len(VB32DE_POS.sFileBody) - nextstop)
+                    VB32DE_POS.sFileBody = VB32DE_POS.sFileBody.Substring(nextstop, Len(VB32DE_POS.sFileBody) - nextstop)
 
                 End If
 
