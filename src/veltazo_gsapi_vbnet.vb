@@ -1,4 +1,3 @@
-Imports System.Runtime.InteropServices
 ''' <summary>
 ''' Turns a PostScript file into a PDF through Ghostscript's own C API.
 ''' </summary>

@@ -1,9 +1,5 @@
-Imports System.Text.RegularExpressions
-Imports System.Threading
-
 ' Every test that drives the window shares the one display, so they run one at a time.
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
-
 ''' <summary>
 ''' The built program started as a process in a folder of its own, driven from outside with
 ''' xdotool and read with xwininfo, as a user at the display would.

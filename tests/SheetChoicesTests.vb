@@ -31,7 +31,7 @@ Public Class SheetChoicesTests
         Assert.DoesNotContain("%filled rectangles change partners", sPs)
         Assert.DoesNotContain("(Olle) show", sPs)
         Assert.Empty(StartedSheet.Phrases(sPs, "%before compass arrow", "%after compass arrow"))
-        Dim header = System.Text.RegularExpressions.Regex.Match(sPs, "\(Pre-scored bridge with VELTAZO (\d{4}-\d\d-\d\d)\) show")
+        Dim header = Regex.Match(sPs, "\(Pre-scored bridge with VELTAZO (\d{4}-\d\d-\d\d)\) show")
         Assert.True(header.Success)
         Assert.Equal(DayOfWeek.Friday, Date.Parse(header.Groups(1).Value).DayOfWeek)
     End Sub

@@ -1,5 +1,3 @@
-Imports System.Text.RegularExpressions
-
 ''' <summary>
 ''' The program started with a BOS command line on boards 1 to 24 and a topscore of 22, with
 ''' Start pressed once.
