@@ -41,21 +41,27 @@ Public Class ProgramRun
     End Sub
 
     ''' <summary>
-    ''' Waits for a shown window whose name fits the pattern and returns its name.
+    ''' Waits for a shown window whose name fits the pattern.
     ''' </summary>
-    Public Function WaitWindow(sPattern As String, Optional iSeconds As Integer = 40) As String
+    Public Sub WaitWindow(sPattern As String, Optional iSeconds As Integer = 40)
         Dim until = DateTime.Now.AddSeconds(iSeconds)
         Do
-            Dim sIds = Tool("xdotool", "search --onlyvisible --name """ & sPattern & """").Trim()
-            If sIds <> "" Then Return Tool("xdotool", "getwindowname " & sIds.Split(CChar(vbLf))(0)).Trim()
+            If HasWindow(sPattern) Then Return
             If program.HasExited Then Assert.Fail("the program ended while waiting for " & sPattern & ": " & program.StandardOutput.ReadToEnd() & program.StandardError.ReadToEnd())
             Assert.True(DateTime.Now < until, "no window " & sPattern)
             Thread.Sleep(200)
         Loop
-    End Function
+    End Sub
 
     Public Function HasWindow(sPattern As String) As Boolean
-        Return Tool("xdotool", "search --onlyvisible --name """ & sPattern & """").Trim() <> ""
+        Return ShownWindow(sPattern) <> ""
+    End Function
+
+    ''' <summary>
+    ''' The id of the first shown window whose name fits the pattern, or "".
+    ''' </summary>
+    Private Shared Function ShownWindow(sPattern As String) As String
+        Return Tool("xdotool", "search --onlyvisible --name """ & sPattern & """").Split(CChar(vbLf))(0).Trim()
     End Function
 
     ''' <summary>
@@ -88,8 +94,7 @@ Public Class ProgramRun
     ''' Sends keys to the window with the given name, as xdotool key or type takes them.
     ''' </summary>
     Public Sub Keys(sWindow As String, sCommand As String)
-        Dim sId = Tool("xdotool", "search --onlyvisible --name """ & sWindow & """").Split(CChar(vbLf))(0).Trim()
-        Tool("xdotool", "windowfocus --sync " & sId)
+        Tool("xdotool", "windowfocus --sync " & ShownWindow(sWindow))
         Tool("xdotool", sCommand)
         Thread.Sleep(300)
     End Sub
