@@ -166,7 +166,7 @@ Public Module veltazo_Postscript
         bEz.x3r = -17.5 * iNp.He / 140 : bEz.y3r = -8.9543 * iNp.He / 140
         bEz.x4r = -17.5 * iNp.He / 140 : bEz.y4r = -20 * iNp.He / 140
         sToPS = sToPS & myBezier(bEz)
-        bEz.y2r = -9.6649875 * iNp.He / 140 : bEz.x2r = 0
+        bEz.y2r = -11.0457 * iNp.He / 140 : bEz.x2r = 0
         bEz.y3r = -20 * iNp.He / 140 : bEz.x3r = 7.8350124999999995 * iNp.He / 140
         bEz.x4r = 17.5 * iNp.He / 140 : bEz.y4r = -20 * iNp.He / 140
         sToPS = sToPS & myBezier(bEz) & vbCrLf
@@ -430,8 +430,8 @@ Public Module veltazo_Postscript
         Dim strY1, strYR, sToPS As String
         strX1 = cmTostring(ciL.Xc, True) : strY1 = cmTostring(ciL.Yc, True)
         strXR = cmTostring(ciL.r, True)
-        currentX = ciL.Xc + Cos(mPiD180 * ciL.toAn)
-        currentY = ciL.Yc + Sin(mPiD180 * ciL.toAn)
+        currentX = ciL.Xc + ciL.r * Cos(mPiD180 * ciL.toAn)
+        currentY = ciL.Yc + ciL.r * Sin(mPiD180 * ciL.toAn)
         sToPS = ""
         If ciL.newPath Then
             sToPS = " newpath "
@@ -654,6 +654,9 @@ Public Module veltazo_Postscript
             ii = iPos + 1
             iPos = InStr(ii, str2A, "\")
         End While
+        ' Parentheses delimit the string in PostScript, so they are escaped too, after the
+        ' backslashes above.
+        str2A = Replace(Replace(str2A, "(", "\("), ")", "\)")
         BugPlace = "002"
         [iS] = 2 : ii = 1
         ' Each pass replaces at most one occurrence of each letter, and [iS] stays nonzero while
@@ -1424,7 +1427,7 @@ L0:
             sToPS = sToPS & "-" & strEi & " " & strEi & " rlineto closepath stroke "
             PrintLine(myHdl, sToPS)
         ElseIf mty = 4 Then  'plus nr 4
-            sToPS = strXo & " " & strYo & " moveto "
+            sToPS = sToPS & strXo & " " & strYo & " moveto "
             sToPS = sToPS & " -" & strRa & " -" & strRa & " rmoveto "
             sToPS = sToPS & strWi & " " & strWi & " rlineto stroke "
             sToPS = sToPS & strXo & " " & strYo & " moveto "
@@ -1432,7 +1435,7 @@ L0:
             sToPS = sToPS & strWi & " -" & strWi & " rlineto stroke "
             PrintLine(myHdl, sToPS)
         ElseIf mty = 5 Then  'Diamond nr 5
-            sToPS = strXo & " " & strYo & " moveto "
+            sToPS = sToPS & strXo & " " & strYo & " moveto "
             sToPS = sToPS & "0 -" & strEi & " rmoveto "
             sToPS = sToPS & "0 " & strEi & " rlineto "
             sToPS = sToPS & "0 " & strEi & " rlineto stroke "

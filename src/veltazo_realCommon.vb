@@ -60,7 +60,7 @@ Public Module veltazo_realCommon
         sParamsLPack = Split(sCdd, sCH)
         j = UBound(sParamsLPack)
 
-        j = IIf(j <= 2, j, UBound(Params) - 1)
+        j = IIf(j <= UBound(Params) - 1, j, UBound(Params) - 1)
         For i = 0 To j
             ' Params(0) is never filled from the input, so parameters start at index 1.
             Params(i + 1) = sParamsLPack(i)
@@ -375,8 +375,9 @@ err:
         Dim uTid As Integer, bv As Boolean
         bv = False
 
-        ' fn is ByRef, so the caller's variable receives the quoted or trimmed path.
-        fn = addQuotes(fn, True, False)
+        ' fn is ByRef, so the caller's variable receives the trimmed path without quotes, which
+        ' FileOpen and Kill take as it is, blanks and all.
+        fn = addQuotes(fn, False, False)
 
 
         On Error GoTo err:
@@ -596,7 +597,7 @@ err:
             BubbleSort(arr)
             bErr = True
             For k = nim To nemm
-                If arr(k) >= 0 Then
+                If arr(k) >= 1 Then
                     bErr = False
                     myMinPositiveButNotZero = arr(k)
                     Exit For
@@ -902,7 +903,8 @@ BSErr:
             ' Process object, and the opened program keeps running.
             If My.Computer.FileSystem.FileExists(fName) Then
                 myShell = System.Diagnostics.Process.Start(fName)
-                myShell.Dispose()
+                ' Start gives Nothing when an already running program opens the file.
+                myShell?.Dispose()
 
             End If
             fLaunchAssociatedFile = True
@@ -1153,7 +1155,7 @@ frr1:
 
     'Others
     Public Const BOSid As String = "zcxmywqq"
-    Public mPiD180 As Double
+    Public mPiD180 As Double = Math.PI / 180
     Public myTimerArr() As String
     ''' <summary>
     ''' The SE_ERR values match the cases in fLaunchErrorCodes.

@@ -107,6 +107,28 @@ Public Class ProgramRun
         WaitWindow("^Outprint ready$", 60)
     End Sub
 
+    ''' <summary>
+    ''' Does the work while a thread of its own answers with Return each shown window whose name
+    ''' fits the pattern: the message boxes of the program's functions that a test calls itself.
+    ''' </summary>
+    Public Shared Function Answering(Of T)(sPattern As String, work As Func(Of T)) As T
+        Dim bDone = False
+        Dim answerer As New Thread(Sub()
+                                        Do Until bDone
+                                            Dim sId = ShownWindow(sPattern)
+                                            If sId <> "" Then Tool("xdotool", "windowfocus --sync " & sId & " key Return")
+                                            Thread.Sleep(200)
+                                        Loop
+                                    End Sub)
+        answerer.Start()
+        Try
+            Return work()
+        Finally
+            bDone = True
+            answerer.Join()
+        End Try
+    End Function
+
     Private Shared Function Tool(sName As String, sArgs As String) As String
         Dim info As New ProcessStartInfo(sName, sArgs)
         info.UseShellExecute = False

@@ -60,4 +60,12 @@ Public Class SheetChoicesTests
         veltazo_Postscript.bPortrait = False
         Assert.Equal("539.2", cmTostring(2.0, False))
     End Sub
+
+    <Fact>
+    Public Sub PathGoesOnFromTheEndOfACircleArc()
+        veltazo_Postscript.bPortrait = True
+        myCircleArc(New circleModel With {.Xc = 1, .Yc = 1, .r = 2, .toAn = 90})
+        ' The arc of radius 2 ends at (1, 3), so a step of 1 to the right ends at (2, 3).
+        Assert.EndsWith(cmTostring(2.0, True) & " " & cmTostring(3.0, True) & " lineto ", myLine(New LineModel With {.x2r = 1}))
+    End Sub
 End Class

@@ -74,6 +74,13 @@ Public Class StartupTests
     End Sub
 
     <Fact>
+    Public Sub SplitCommandParametersTakesFourParameters()
+        ' The function first advises, once a run, to use the BOS version instead.
+        Assert.True(ProgramRun.Answering("^VELTAZO", Function() SplitCommandParameters("a=1 b=2 c=3 d=4", " ")))
+        Assert.Equal({Nothing, "1", "2", "3", "4", "", "", ""}, Params)
+    End Sub
+
+    <Fact>
     Public Sub MyGetDataToEndFindsTheValueUpToItsEnd()
         Dim sDlmText = "Title=Club" & vbCrLf & "From board=17" & vbCrLf & "To board=32" & vbCrLf
         Assert.Equal("17", myGetDataToEnd(sDlmText, "FROM BOARD=", vbCrLf, False))
