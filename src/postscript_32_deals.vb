@@ -69,6 +69,17 @@ Public Class postscript_32_deals
 
         Else
 
+            ' Removing both outputs first means a failed conversion leaves no PDF from an earlier
+            ' run. A PDF still open in a viewer cannot be removed; Start then changes nothing and
+            ' can be pressed again once the viewer is closed.
+            Try
+                If System.IO.File.Exists(VB32DE_POS.sFilePS) Then Kill(VB32DE_POS.sFilePS)
+                If System.IO.File.Exists(VB32DE_POS.sFilePDF) Then Kill(VB32DE_POS.sFilePDF)
+            Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation, "Close the old outprint")
+                Return False
+            End Try
+
             VB32DE_POS.My_first_time = True
 
             i_include_filler = 0
@@ -84,11 +95,6 @@ Public Class postscript_32_deals
             ' fGeneratePSData writes the %%Page comment only when mypageN is above 0.
             mypageN = 1
 
-            ' Removing both outputs first means a failed conversion leaves no PDF from an earlier
-            ' run.
-            If System.IO.File.Exists(VB32DE_POS.sFilePS) Then Kill(VB32DE_POS.sFilePS)
-            If System.IO.File.Exists(VB32DE_POS.sFilePDF) Then Kill(VB32DE_POS.sFilePDF)
-
             myHdl = FreeFile()
 
 
@@ -97,7 +103,7 @@ Public Class postscript_32_deals
             FileOpen(myHdl, VB32DE_POS.sFilePS, OpenMode.Output)
             myOK = myHeader(myHdl, False, "")
 
-            myOK = fGeneratePSData(1)
+            VB32DE_POS.bok = fGeneratePSData(1)
             myOK = MyReInit()
 
             myOK = myFooter(myHdl, False)
@@ -105,20 +111,22 @@ Public Class postscript_32_deals
             FileClose(myHdl)
 
             Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
-            VB32DE_POS.bok = veltazo_gsapi_vbnet.ConvertFile(VB32DE_POS.sFilePS, VB32DE_POS.sFilePDF, False)
+            ' A page body that failed part-way is not converted, so no PDF is offered to Print.
+            VB32DE_POS.bok = VB32DE_POS.bok AndAlso veltazo_gsapi_vbnet.ConvertFile(VB32DE_POS.sFilePS, VB32DE_POS.sFilePDF, False)
             VB32DE_POS.CalcNow = 0
             Me.Cursor = System.Windows.Forms.Cursors.Default
 
             lblWritingNow.ForeColor = System.Drawing.ColorTranslator.FromOle(RGB(0, 0, 0))
-            lblWritingNow.Text = "Outprint ready"
+            lblWritingNow.Text = IIf(VB32DE_POS.bok, "Outprint ready", "Outprint failed")
             lblWritingNow.Visible = True
             lblWritingNow.Enabled = True
 
-            ' Start stays hidden until Print is pressed; cmdPrint_Click_1 shows it again.
-            cmdPrint.Visible = True
-            cmdStart.Visible = False
+            ' Start stays hidden until Print is pressed; cmdPrint_Click_1 shows it again. After a
+            ' failed outprint Print stays hidden and Start stays.
+            cmdPrint.Visible = VB32DE_POS.bok
+            cmdStart.Visible = Not VB32DE_POS.bok
 
-            fStart = True
+            fStart = VB32DE_POS.bok
 
         End If
 
@@ -244,11 +252,12 @@ Public Class postscript_32_deals
                     VB32DE_POS.bNoWebData = True
 
                 Else
-                    ' The chosen name must contain an underscore, because everything before the
-                    ' last "_" becomes the stem. For example, C:\x\ev_WEBdata.txt gives
-                    ' C:\x\ev_ScoreSheet.pdf and C:\x\ev_ScoreSheet.ps. With no underscore,
-                    ' nextstop is 0 and Substring(0, -1) throws.
+                    ' Everything before the last "_" becomes the stem. For example,
+                    ' C:\x\ev_WEBdata.txt gives C:\x\ev_ScoreSheet.pdf and C:\x\ev_ScoreSheet.ps.
+                    ' A name with no underscore keeps all but its extension: C:\x\ev.txt gives
+                    ' C:\x\ev_ScoreSheet.pdf.
                     nextstop = InStrRev(VB32DE_POS.sFileWEB, "_")
+                    If nextstop = 0 Then nextstop = Len(VB32DE_POS.sFileWEB) - Len(System.IO.Path.GetExtension(VB32DE_POS.sFileWEB)) + 1
                     VB32DE_POS.sFilePDF = VB32DE_POS.sFileWEB.Substring(0, (nextstop - 1)) & "_ScoreSheet.pdf"
                     VB32DE_POS.sFilePS = VB32DE_POS.sFileWEB.Substring(0, (nextstop - 1)) & "_ScoreSheet.ps"
                     VB32DE_POS.sFileBody = VB32DE_POS.sFileWEB.Substring(0, (nextstop - 1))
@@ -285,14 +294,18 @@ Public Class postscript_32_deals
             If nextstop > 0 Then
                 txtTopScore.Text = "IMP"
             Else
-                ' With neither [IMP] nor [TOP] in the file, nextstop is 0 and InStr with a start
-                ' of 0 throws.
+                ' With neither [IMP] nor [TOP] in the file the topscore is "000", as without the
+                ' file, and stays visible so that it can be typed.
+                WEB_score = "000"
                 nextstop = InStr(resulT, "[TOP]")
-                k = InStr(nextstop, resulT, vbCrLf)
-                ' "[TOP]" is five characters, so Mid starts just after the tag and stops at the
-                ' next CrLf; for example, "[TOP] 22" & vbCrLf gives "22". A [TOP] line with no
-                ' CrLf after it makes k 0 and the length negative.
-                WEB_score = Trim(Mid(resulT, nextstop + 5, k - nextstop - 5))
+                If nextstop > 0 Then
+                    k = InStr(nextstop, resulT, vbCrLf)
+                    ' "[TOP]" is five characters, so Mid starts just after the tag and stops at
+                    ' the next CrLf, or at the end of the file on a last line without one; for
+                    ' example, "[TOP] 22" & vbCrLf gives "22".
+                    If k = 0 Then k = Len(resulT) + 1
+                    WEB_score = Trim(Mid(resulT, nextstop + 5, k - nextstop - 5))
+                End If
                 txtTopScore.Text = WEB_score
             End If
 
@@ -331,14 +344,12 @@ Public Class postscript_32_deals
 
         End If
 
-        lblStartDeal.Text = "First board # " & VB32DE_POS.iFirstDLM
-
-
         ' Raises cbostartdeal_SelectedIndexChanged, which rewrites both deal labels from the combo
-        ' text; lblStopDeal is then set again on the next statement.
+        ' text; both are then set again from iFirstDLM, the first board of the DLM file.
         cboStartDeal.SelectedIndex = 0
 
 
+        lblStartDeal.Text = "First board # " & VB32DE_POS.iFirstDLM
         lblStopDeal.Text = "Last board # " & VB32DE_POS.myAmount - 1 + VB32DE_POS.iFirstDLM
 
 
@@ -928,7 +939,7 @@ Public Class postscript_32_deals
         ' The initials share the D column, one row lower, in the header row.
         myOK = MyMoveToPoint((x_all_5 + x_all_6) / 2.0, loc_left_x_1 - VB32DE_POS.UP + VB32DE_POS.Ys, myHdl)
 
-        mystr = "/phrase {(" & VB32DE_POS.ScoreKeeper & ")} def phrase currentpoint " &
+        mystr = "/phrase {(" & cvAsciiToPsNotation(VB32DE_POS.ScoreKeeper) & ")} def phrase currentpoint " &
                           "pop phrase stringwidth pop" &
                                                 " 2 div neg add currentpoint exch pop moveto show" & vbCrLf
         PrintLine(myHdl, mystr)
@@ -1405,8 +1416,9 @@ Public Class postscript_32_deals
 
         ' Form_Initialize_Renamed reaches here before Load has filled cboStartDeal, and CInt of an
         ' empty Text throws. The label is therefore updated only once Load has set bLoadedOKlocal.
+        ' With a DLM file the list holds only "1" and the boards start at iFirstDLM.
         If VB32DE_POS.bLoadedOKlocal Then
-            lblStopDeal.Text = "Last board # " & iAm - 1 + CInt(cboStartDeal.Text)
+            lblStopDeal.Text = "Last board # " & iAm - 1 + IIf(VB32DE_POS.bHaveDLM, VB32DE_POS.iFirstDLM, CInt(cboStartDeal.Text))
         End If
 
         fSetSizes = True

@@ -45,6 +45,21 @@ Public Class StartupTests
     End Sub
 
     <Fact>
+    Public Sub WebDataWithoutTopscoreTagOrLastLineEndGivesTheSheet()
+        ' Neither [TOP] nor [IMP] gives the topscore 000; a [TOP] line that ends the file without
+        ' CrLf is read to the end.
+        For Each webData In New Dictionary(Of String, String) From {{"Scores only" & vbCrLf, "000"}, {"[TOP] 22", "22"}}
+            Using run As New ProgramRun()
+                run.Start(run.MakeBos("Club", "1", sDlm, webData.Key))
+                run.WaitWindow(sMainWindow)
+                run.PressStart()
+                Assert.Contains("used with a topscore of " & webData.Value & ".) show",
+                                File.ReadAllText(Path.Combine(run.Folder, "Club", "dump", "Club#1_ScoreSheet.ps")))
+            End Using
+        Next
+    End Sub
+
+    <Fact>
     Public Sub SplitBosCommandParametersModesAndPaths()
         Dim sCmd = "Option=Standard Event=Örebro Hall Session=afternoon BOS=C:\FrontPrint\Data\handPrints"
         Assert.True(VB32DE_POS.splitBOScommandParameters(sCmd))
