@@ -210,6 +210,8 @@ Public Class postscript_32_deals
                     FileOpen(myHdl, sFileDLM, OpenMode.Binary)
                     FileGet(myHdl, resulT, -1, False)
                     FileClose(myHdl)
+                    ' Ends a last line without CrLf, so that myGetDataToEnd finds its end too.
+                    resulT = resulT & vbCrLf
                     sCommand = "From board="
                     VB32DE_POS.iFirstDLM = myGetDataToEnd(resulT, sCommand, vbCrLf, False)
 

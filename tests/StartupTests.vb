@@ -37,7 +37,8 @@ Public Class StartupTests
     <Fact>
     Public Sub DlmRangeGivenBackwardsIsSwapped()
         Using run As New ProgramRun()
-            run.Start(run.MakeBos("Club", "1", "From board=40" & vbCrLf & "To board=17" & vbCrLf, sWeb))
+            ' The last line has no CrLf.
+            run.Start(run.MakeBos("Club", "1", "From board=40" & vbCrLf & "To board=17", sWeb))
             run.WaitWindow(sMainWindow)
             Assert.False(run.HasWindow("^Serious problem\)$"))
             Assert.True(run.HasWindow("^Last board # 40$"))
