@@ -292,6 +292,8 @@ Public Class postscript_32_deals
             FileOpen(myHdl, VB32DE_POS.sFileWEB, OpenMode.Binary)
             FileGet(myHdl, resulT, -1, False)
             FileClose(myHdl)
+            ' Ends a last line without CrLf, as for the DLM file above.
+            resulT = resulT & vbCrLf
             nextstop = InStr(resulT, "[IMP]")
             If nextstop > 0 Then
                 txtTopScore.Text = "IMP"
@@ -303,9 +305,7 @@ Public Class postscript_32_deals
                 If nextstop > 0 Then
                     k = InStr(nextstop, resulT, vbCrLf)
                     ' "[TOP]" is five characters, so Mid starts just after the tag and stops at
-                    ' the next CrLf, or at the end of the file on a last line without one; for
-                    ' example, "[TOP] 22" & vbCrLf gives "22".
-                    If k = 0 Then k = Len(resulT) + 1
+                    ' the next CrLf; for example, "[TOP] 22" & vbCrLf gives "22".
                     WEB_score = Trim(Mid(resulT, nextstop + 5, k - nextstop - 5))
                 End If
                 txtTopScore.Text = WEB_score
