@@ -13,7 +13,7 @@ Public Module VB32DE_POS
     Public YsgC32 As Double = 0.5
     Public Ysg As Double
     Public UP As Single
-    Public OF_Renamed As Single
+    Public OffFactor As Single
     Public MyYearNow, MyMonthNow, MyDayNow As Integer
     Public MyYearOffSet, MyMonthOffSet, MyDayOffSet As Integer
     Public MyJulian, AnyDay, MyWeekDay, myDoW As Integer

@@ -17,7 +17,7 @@ Public Class postscript_32_deals
     ''' <summary>
     ''' Called from the constructor after InitializeComponent, so it runs before Load and fLoadForm.
     ''' </summary>
-    Private Sub Form_Initialize_Renamed()
+    Private Sub Form_Initialize()
         ' -- obs: Samma som uppstart utom DIM
         On Error GoTo 0
         VB32DE_POS.HideRaster = True
@@ -159,7 +159,7 @@ Public Class postscript_32_deals
         VB32DE_POS.DateSelected = False
         VB32DE_POS.UP = 0.15
 
-        VB32DE_POS.OF_Renamed = 0.3
+        VB32DE_POS.OffFactor = 0.3
         txtHeader.Text = VB32DE_POS.sHeaderTextWithOutDate & "zzzz-zz-zz"
 
         VB32DE_POS.bIsBos = False
@@ -534,7 +534,7 @@ Public Class postscript_32_deals
             PrintLine(myHdl, "%%Page: " & CShort(mypageN) & " " & CShort(mypageN))
         End If
 
-        ' Skipped while HideRaster is True, which Form_Initialize_Renamed sets. Otherwise it draws
+        ' Skipped while HideRaster is True, which Form_Initialize sets. Otherwise it draws
         ' the phrase in 0.90 gray, rotated 60 degrees around 340 421.37. gsave and grestore keep
         ' the rotation and gray out of the rest of the page.
         If VB32DE_POS.HideRaster Then
@@ -759,9 +759,9 @@ Public Class postscript_32_deals
         JANlogo.center = True
         JANlogo.He = 11.5
         JANlogo.rot = 22
-        JANlogo.RGB_Renamed.fillBlue = 0.95
-        JANlogo.RGB_Renamed.fillGreen = 1.0
-        JANlogo.RGB_Renamed.fillRed = 0.95
+        JANlogo.RGB.fillBlue = 0.95
+        JANlogo.RGB.fillGreen = 1.0
+        JANlogo.RGB.fillRed = 0.95
         Dim myFactor As Int32
 
         myFactor = 275
@@ -857,7 +857,7 @@ Public Class postscript_32_deals
             PrintLine(myHdl, "(A+B and C+D play one round less together than for 24 or 36 deals.) show" & vbCrLf)
         End If
 
-        VB32DE_POS.OF_Renamed = 0.45
+        VB32DE_POS.OffFactor = 0.45
 
         myTopOff = 0.13
 
@@ -885,7 +885,7 @@ Public Class postscript_32_deals
 
         ' 0.46 × 0.45 + 0.13 ≈ 0.337 to the right of loc_left_x_5; the board numbers below use the
         ' same offset.
-        myRef = myOff * VB32DE_POS.OF_Renamed + myTopOff
+        myRef = myOff * VB32DE_POS.OffFactor + myTopOff
 
         myOK = MyMoveToPoint(loc_left_x_5 + myRef,
                           loc_left_x_1 + VB32DE_POS.Ys - VB32DE_POS.UP, myHdl)
@@ -952,7 +952,7 @@ Public Class postscript_32_deals
         ' Printed board numbers always run from 1 to myAmount because iTopOnPage is 1; the chosen
         ' start deal affects only the group labels.
         For k_pno = iTopOnPage To VB32DE_POS.myAmount - 1 + iTopOnPage
-            myRef = myOff * VB32DE_POS.OF_Renamed + myTopOff
+            myRef = myOff * VB32DE_POS.OffFactor + myTopOff
             current_y = current_y + VB32DE_POS.Ys
 
 
@@ -1416,7 +1416,7 @@ Public Class postscript_32_deals
         VB32DE_POS.Ys = 19.2 / iAm
         VB32DE_POS.Ysg = 32 * VB32DE_POS.YsgC32 / iAm
 
-        ' Form_Initialize_Renamed reaches here before Load has filled cboStartDeal, and CInt of an
+        ' Form_Initialize reaches here before Load has filled cboStartDeal, and CInt of an
         ' empty Text throws. The label is therefore updated only once Load has set bLoadedOKlocal.
         ' With a DLM file the list holds only "1" and the boards start at iFirstDLM.
         If VB32DE_POS.bLoadedOKlocal Then

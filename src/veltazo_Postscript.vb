@@ -30,7 +30,7 @@ Public Module veltazo_Postscript
         Public y_bott As Double
         Public He As Double
         Public LineW As Double
-        Public RGB_Renamed As RGBmodel
+        Public RGB As RGBmodel
         Public rot As Integer
         Public center As Boolean
         Public iHdl As Integer
@@ -141,7 +141,7 @@ Public Module veltazo_Postscript
         Dim sToPS As String = ""
         bEz.newPath = False : lnP.newPath = False
         lnP.lW = 0.0001 : bEz.lW = 0.0001
-        strC = iNp.RGB_Renamed.fillGrey
+        strC = iNp.RGB.fillGrey
         If Len(strC) = 0 Then
             strC = 0.9
         End If
@@ -251,24 +251,24 @@ Public Module veltazo_Postscript
         ' Any nonzero RGB channel selects colour, with each channel clamped to 0..1. When all
         ' channels and the grey are 0, grey 0.9 is used, so black cannot be requested through grey
         ' 0.
-        If iNp.RGB_Renamed.fillBlue + iNp.RGB_Renamed.fillGreen + iNp.RGB_Renamed.fillRed <> 0 Then
+        If iNp.RGB.fillBlue + iNp.RGB.fillGreen + iNp.RGB.fillRed <> 0 Then
             bColor = True
-            If iNp.RGB_Renamed.fillRed > 1 Then iNp.RGB_Renamed.fillRed = 1
-            If iNp.RGB_Renamed.fillRed <= 0 Then iNp.RGB_Renamed.fillRed = 0
-            If iNp.RGB_Renamed.fillGreen > 1 Then iNp.RGB_Renamed.fillGreen = 1
-            If iNp.RGB_Renamed.fillGreen <= 0 Then iNp.RGB_Renamed.fillGreen = 0
-            If iNp.RGB_Renamed.fillBlue > 1 Then iNp.RGB_Renamed.fillBlue = 1
-            If iNp.RGB_Renamed.fillBlue <= 0 Then iNp.RGB_Renamed.fillBlue = 0
-            strC = MyNumTostring(iNp.RGB_Renamed.fillRed, 4) & " " & _
-                MyNumTostring(iNp.RGB_Renamed.fillGreen, 4) & " " & _
-                MyNumTostring(iNp.RGB_Renamed.fillBlue, 4)
+            If iNp.RGB.fillRed > 1 Then iNp.RGB.fillRed = 1
+            If iNp.RGB.fillRed <= 0 Then iNp.RGB.fillRed = 0
+            If iNp.RGB.fillGreen > 1 Then iNp.RGB.fillGreen = 1
+            If iNp.RGB.fillGreen <= 0 Then iNp.RGB.fillGreen = 0
+            If iNp.RGB.fillBlue > 1 Then iNp.RGB.fillBlue = 1
+            If iNp.RGB.fillBlue <= 0 Then iNp.RGB.fillBlue = 0
+            strC = MyNumTostring(iNp.RGB.fillRed, 4) & " " & _
+                MyNumTostring(iNp.RGB.fillGreen, 4) & " " & _
+                MyNumTostring(iNp.RGB.fillBlue, 4)
 
         Else
-            If iNp.RGB_Renamed.fillGrey <> 0 Then
-                If iNp.RGB_Renamed.fillGrey > 1 Then iNp.RGB_Renamed.fillGrey = 1
-                If iNp.RGB_Renamed.fillGrey <= 0 Then iNp.RGB_Renamed.fillGrey = 0
+            If iNp.RGB.fillGrey <> 0 Then
+                If iNp.RGB.fillGrey > 1 Then iNp.RGB.fillGrey = 1
+                If iNp.RGB.fillGrey <= 0 Then iNp.RGB.fillGrey = 0
                 bColor = False
-                strC = MyNumTostring(iNp.RGB_Renamed.fillGrey, 4)
+                strC = MyNumTostring(iNp.RGB.fillGrey, 4)
             Else
                 bColor = False
                 strC = "0.9"
