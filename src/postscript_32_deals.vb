@@ -6,7 +6,7 @@ Imports VB6 = Microsoft.VisualBasic.Compatibility.VB6
 Public Class postscript_32_deals
     Inherits System.Windows.Forms.Form
 
-    Private Sub postscript_32_deals_Load1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub postscript_32_deals_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         VB32DE_POS.bok = fLoadForm()
 
         ' Set only after fLoadForm has filled cboStartDeal, whose text fSetSizes reads from then
@@ -121,7 +121,7 @@ Public Class postscript_32_deals
             lblWritingNow.Visible = True
             lblWritingNow.Enabled = True
 
-            ' Start stays hidden until Print is pressed; cmdPrint_Click_1 shows it again. After a
+            ' Start stays hidden until Print is pressed; cmdPrint_Click shows it again. After a
             ' failed outprint Print stays hidden and Start stays.
             cmdPrint.Visible = VB32DE_POS.bok
             cmdStart.Visible = Not VB32DE_POS.bok
@@ -1353,7 +1353,7 @@ Public Class postscript_32_deals
         VB32DE_POS.bok = fSetSizes(VB32DE_POS.myAmount)
 
     End Sub
-    Private Sub optDealAmount32_CheckedChanged_1(sender As Object, e As EventArgs) Handles optDealAmount32.CheckedChanged
+    Private Sub optDealAmount32_CheckedChanged(sender As Object, e As EventArgs) Handles optDealAmount32.CheckedChanged
         VB32DE_POS.Deals_24Form = False
         VB32DE_POS.Deals_28Form = False
         VB32DE_POS.Deals_32Form = True
@@ -1363,7 +1363,7 @@ Public Class postscript_32_deals
         VB32DE_POS.bok = fSetSizes(VB32DE_POS.myAmount)
 
     End Sub
-    Private Sub optDealAmount36_CheckedChanged_1(sender As Object, e As EventArgs) Handles optDealAmount36.CheckedChanged
+    Private Sub optDealAmount36_CheckedChanged(sender As Object, e As EventArgs) Handles optDealAmount36.CheckedChanged
 
         VB32DE_POS.Deals_24Form = False
         VB32DE_POS.Deals_28Form = False
@@ -1397,10 +1397,10 @@ Public Class postscript_32_deals
     Private Sub sldWeekOff_Scroll(sender As Object, e As ScrollEventArgs) Handles sldWeekOff.Scroll
         myOK = fGetDateInfo(False)
     End Sub
-    Private Sub cmdStart_Click_1(sender As Object, e As EventArgs) Handles cmdStart.Click
+    Private Sub cmdStart_Click(sender As Object, e As EventArgs) Handles cmdStart.Click
         VB32DE_POS.bok = fStart()
     End Sub
-    Private Sub cmdPrint_Click_1(sender As Object, e As EventArgs) Handles cmdPrint.Click
+    Private Sub cmdPrint_Click(sender As Object, e As EventArgs) Handles cmdPrint.Click
         VB32DE_POS.bok = fLaunchAssociatedFile(VB32DE_POS.sFilePDF, False, False)
         cmdStart.Visible = True
         cmdStart.Select()
