@@ -469,7 +469,7 @@ Public Class postscript_32_deals
         Dim xToPoint_2 As Double
 
         Dim iTopOnPage As Int32
-        Dim mypage As Double
+        Dim x_tick As Double
         Dim myRef As Double
         Dim myAvt As Double
         Dim myTopOff As Double
@@ -504,7 +504,7 @@ Public Class postscript_32_deals
         Dim iPos As Int32
 
         Dim myOff As Double
-        Dim loc_left_x_1 As Double
+        Dim loc_top_y As Double
         Dim loc_left_x_2 As Double
         Dim loc_left_x_3 As Double
         Dim loc_left_x_4 As Double
@@ -520,7 +520,7 @@ Public Class postscript_32_deals
         Dim x_all_add_1 As Double
 
         Dim myS As String
-        Dim resulT As String
+        Dim myMidS As String
         Dim myThinS As String
 
         Dim x_all As Double
@@ -576,7 +576,7 @@ Public Class postscript_32_deals
         loc_left_x_4 = loc_left_x_5 - 4 * x_all_1
         ' Vertical base of the grid, used for every y below. It moves with the row height; for
         ' example, 4.5 + 4 × 0.8 = 7.7 for 24 deals.
-        loc_left_x_1 = 4.5 + 4 * VB32DE_POS.Ys
+        loc_top_y = 4.5 + 4 * VB32DE_POS.Ys
 
         myAvt = 0.3
         myOK = mkDiacriticPostCode(myHdl)
@@ -589,7 +589,7 @@ Public Class postscript_32_deals
         PrintLine(myHdl, mystr)
 
         current_y = -3.0
-        myOK = MyMoveToPoint(loc_left_x_4 + myRef + myAvt, loc_left_x_1 + current_y, myHdl)
+        myOK = MyMoveToPoint(loc_left_x_4 + myRef + myAvt, loc_top_y + current_y, myHdl)
 
         mystr = "(" & myHeaderPS & ") show" & vbCrLf
 
@@ -625,52 +625,52 @@ Public Class postscript_32_deals
 
         ' Each 4-board group shades the score columns of the pair printed left and right of that
         ' group's box: rows 1–4 A and C, rows 5–8 C and B, rows 9–12 B and A, then repeating.
-        ' Board n occupies loc_left_x_1 + n*Ys to (n+1)*Ys. An 8*Ys block covers two consecutive
+        ' Board n occupies loc_top_y + n*Ys to (n+1)*Ys. An 8*Ys block covers two consecutive
         ' groups in the same column. Each deal amount closes its last group with a 4*Ys block, so
         ' no shading runs past board myAmount.
         If optChangePartnersYes.Checked Then
             PrintLine(myHdl, "%filled rectangles change partners")
-            myOK = MyFillRectangle(x_all_2, loc_left_x_1 + VB32DE_POS.Ys, 3 * myOff, 4 * VB32DE_POS.Ys, myHdl)            'charge
-            myOK = MyFillRectangle(x_all_4, loc_left_x_1 + VB32DE_POS.Ys, 3 * myOff, 8 * VB32DE_POS.Ys, myHdl)
-            myOK = MyFillRectangle(x_all_3, loc_left_x_1 + 5 * VB32DE_POS.Ys, 3 * myOff, 8 * VB32DE_POS.Ys, myHdl)
-            myOK = MyFillRectangle(x_all_2, loc_left_x_1 + 9 * VB32DE_POS.Ys, 3 * myOff, 8 * VB32DE_POS.Ys, myHdl)
-            myOK = MyFillRectangle(x_all_4, loc_left_x_1 + 13 * VB32DE_POS.Ys, 3 * myOff, 8 * VB32DE_POS.Ys, myHdl)
-            myOK = MyFillRectangle(x_all_3, loc_left_x_1 + 17 * VB32DE_POS.Ys, 3 * myOff, 8 * VB32DE_POS.Ys, myHdl)
+            myOK = MyFillRectangle(x_all_2, loc_top_y + VB32DE_POS.Ys, 3 * myOff, 4 * VB32DE_POS.Ys, myHdl)            'charge
+            myOK = MyFillRectangle(x_all_4, loc_top_y + VB32DE_POS.Ys, 3 * myOff, 8 * VB32DE_POS.Ys, myHdl)
+            myOK = MyFillRectangle(x_all_3, loc_top_y + 5 * VB32DE_POS.Ys, 3 * myOff, 8 * VB32DE_POS.Ys, myHdl)
+            myOK = MyFillRectangle(x_all_2, loc_top_y + 9 * VB32DE_POS.Ys, 3 * myOff, 8 * VB32DE_POS.Ys, myHdl)
+            myOK = MyFillRectangle(x_all_4, loc_top_y + 13 * VB32DE_POS.Ys, 3 * myOff, 8 * VB32DE_POS.Ys, myHdl)
+            myOK = MyFillRectangle(x_all_3, loc_top_y + 17 * VB32DE_POS.Ys, 3 * myOff, 8 * VB32DE_POS.Ys, myHdl)
 
             If VB32DE_POS.Deals_24Form Then
-                myOK = MyFillRectangle(x_all_2, loc_left_x_1 + 21 * VB32DE_POS.Ys, 3 * myOff,
+                myOK = MyFillRectangle(x_all_2, loc_top_y + 21 * VB32DE_POS.Ys, 3 * myOff,
                                        4 * VB32DE_POS.Ys, myHdl)
             ElseIf VB32DE_POS.Deals_28Form Then
-                myOK = MyFillRectangle(x_all_2, loc_left_x_1 + 21 * VB32DE_POS.Ys, 3 * myOff,
+                myOK = MyFillRectangle(x_all_2, loc_top_y + 21 * VB32DE_POS.Ys, 3 * myOff,
                                        8 * VB32DE_POS.Ys, myHdl)
-                myOK = MyFillRectangle(x_all_4, loc_left_x_1 + 25 * VB32DE_POS.Ys, 3 * myOff,
+                myOK = MyFillRectangle(x_all_4, loc_top_y + 25 * VB32DE_POS.Ys, 3 * myOff,
                                        4 * VB32DE_POS.Ys, myHdl)
 
             ElseIf VB32DE_POS.Deals_32Form Then
-                myOK = MyFillRectangle(x_all_2, loc_left_x_1 + 21 * VB32DE_POS.Ys, 3 * myOff,
+                myOK = MyFillRectangle(x_all_2, loc_top_y + 21 * VB32DE_POS.Ys, 3 * myOff,
                                        8 * VB32DE_POS.Ys, myHdl)
-                myOK = MyFillRectangle(x_all_4, loc_left_x_1 + 25 * VB32DE_POS.Ys, 3 * myOff,
+                myOK = MyFillRectangle(x_all_4, loc_top_y + 25 * VB32DE_POS.Ys, 3 * myOff,
                                        8 * VB32DE_POS.Ys, myHdl)
-                myOK = MyFillRectangle(x_all_3, loc_left_x_1 + 29 * VB32DE_POS.Ys, 3 * myOff,
+                myOK = MyFillRectangle(x_all_3, loc_top_y + 29 * VB32DE_POS.Ys, 3 * myOff,
                                        4 * VB32DE_POS.Ys, myHdl)
 
             ElseIf VB32DE_POS.Deals_36Form Then
-                myOK = MyFillRectangle(x_all_2, loc_left_x_1 + 21 * VB32DE_POS.Ys, 3 * myOff,
+                myOK = MyFillRectangle(x_all_2, loc_top_y + 21 * VB32DE_POS.Ys, 3 * myOff,
                                        8 * VB32DE_POS.Ys, myHdl)
-                myOK = MyFillRectangle(x_all_4, loc_left_x_1 + 25 * VB32DE_POS.Ys, 3 * myOff,
+                myOK = MyFillRectangle(x_all_4, loc_top_y + 25 * VB32DE_POS.Ys, 3 * myOff,
                                        8 * VB32DE_POS.Ys, myHdl)
-                myOK = MyFillRectangle(x_all_3, loc_left_x_1 + 29 * VB32DE_POS.Ys, 3 * myOff,
+                myOK = MyFillRectangle(x_all_3, loc_top_y + 29 * VB32DE_POS.Ys, 3 * myOff,
                                        8 * VB32DE_POS.Ys, myHdl)
-                myOK = MyFillRectangle(x_all_2, loc_left_x_1 + 33 * VB32DE_POS.Ys, 3 * myOff,
+                myOK = MyFillRectangle(x_all_2, loc_top_y + 33 * VB32DE_POS.Ys, 3 * myOff,
                                        4 * VB32DE_POS.Ys, myHdl)
             End If
         Else
 
             ' Without partner change, A and C are shaded over all myAmount rows.
-            myOK = MyFillRectangle(x_all_2, loc_left_x_1 + VB32DE_POS.Ys, 3 * myOff,
+            myOK = MyFillRectangle(x_all_2, loc_top_y + VB32DE_POS.Ys, 3 * myOff,
                                    VB32DE_POS.myAmount * VB32DE_POS.Ys, myHdl)            'charge
 
-            myOK = MyFillRectangle(x_all_4, loc_left_x_1 + VB32DE_POS.Ys, 3 * myOff,
+            myOK = MyFillRectangle(x_all_4, loc_top_y + VB32DE_POS.Ys, 3 * myOff,
                                    VB32DE_POS.myAmount * VB32DE_POS.Ys, myHdl)
 
         End If
@@ -678,16 +678,16 @@ Public Class postscript_32_deals
         ' PostScript line widths. Fix truncates, so these give 1.8, 1.3 and 0.6. VB6.Format
         ' follows the current culture and may write a decimal comma, which PostScript would not
         ' read as one number, so any comma becomes a period. myS is used for wide lines and
-        ' myThinS for thin ones; resulT goes to the group boxes below.
+        ' myThinS for thin ones; myMidS goes to the group boxes below.
         myS = VB6.Format((0.1 * (Fix(18.925196850393704))), "#0.0")
         iPos = InStr(myS, ",")
         If iPos > 0 Then
             Mid(myS, iPos, 1) = "."
         End If
-        resulT = VB6.Format((0.1 * (Fix(13.255905511811022))), "#0.0")
-        iPos = InStr(resulT, ",")
+        myMidS = VB6.Format((0.1 * (Fix(13.255905511811022))), "#0.0")
+        iPos = InStr(myMidS, ",")
         If iPos > 0 Then
-            Mid(resulT, iPos, 1) = "."
+            Mid(myMidS, iPos, 1) = "."
         End If
         myThinS = VB6.Format((0.1 * (Fix(6.169291338582677))), "#0.0")
         iPos = InStr(myThinS, ",")
@@ -698,16 +698,16 @@ Public Class postscript_32_deals
         PrintLine(myHdl, "%wide lines horisontally")
 
 
-        myOK = MyDrawLine(loc_left_x_4, loc_left_x_1 + 0 * VB32DE_POS.Ys,
-                              x_all_6, loc_left_x_1 + 0 * VB32DE_POS.Ys, myHdl, myS)
+        myOK = MyDrawLine(loc_left_x_4, loc_top_y + 0 * VB32DE_POS.Ys,
+                              x_all_6, loc_top_y + 0 * VB32DE_POS.Ys, myHdl, myS)
 
 
         ' Wide lines at rows 1, 5, 9 … myAmount + 1, that is, above the first board and under
         ' every fourth. myAmount must be a multiple of 4 for the last line to close the grid.
         For k = 1 To VB32DE_POS.myAmount + 1 Step 4
             yRef = k * VB32DE_POS.Ys
-            myOK = MyDrawLine(loc_left_x_4, loc_left_x_1 + yRef,
-                              x_all_6, loc_left_x_1 + yRef, myHdl, myS)
+            myOK = MyDrawLine(loc_left_x_4, loc_top_y + yRef,
+                              x_all_6, loc_top_y + yRef, myHdl, myS)
 
         Next k
 
@@ -715,11 +715,11 @@ Public Class postscript_32_deals
         ' These bound the A–D caption row above the grid and the spare row below it, and span only
         ' the score columns from x_all_2 to x_all_6.
         yRef = -VB32DE_POS.Ys
-        myOK = MyDrawLine(x_all_2, loc_left_x_1 + yRef,
-                          x_all_6, loc_left_x_1 + yRef, myHdl, myS)
+        myOK = MyDrawLine(x_all_2, loc_top_y + yRef,
+                          x_all_6, loc_top_y + yRef, myHdl, myS)
         yRef = (VB32DE_POS.myAmount + 2) * VB32DE_POS.Ys
-        myOK = MyDrawLine(x_all_2, loc_left_x_1 + yRef,
-                          x_all_6, loc_left_x_1 + yRef, myHdl, myS)
+        myOK = MyDrawLine(x_all_2, loc_top_y + yRef,
+                          x_all_6, loc_top_y + yRef, myHdl, myS)
 
         PrintLine(myHdl, "%thin lines horisontally")
 
@@ -727,32 +727,32 @@ Public Class postscript_32_deals
             yRef = k_pno * VB32DE_POS.Ys
             myRef = 0
 
-            myOK = MyDrawLine(loc_left_x_5, loc_left_x_1 + yRef,
-                              x_all_6 + myRef, loc_left_x_1 + yRef, myHdl, myThinS)
+            myOK = MyDrawLine(loc_left_x_5, loc_top_y + yRef,
+                              x_all_6 + myRef, loc_top_y + yRef, myHdl, myThinS)
 
         Next k_pno
 
         PrintLine(myHdl, "%wide lines vertically")
 
-        myOK = MyDrawLine(loc_left_x_4, loc_left_x_1,
-                          loc_left_x_4, loc_left_x_1 + (VB32DE_POS.myAmount + 1) * VB32DE_POS.Ys, myHdl, myS)
-        myOK = MyDrawLine(loc_left_x_5, loc_left_x_1,
-                          loc_left_x_5, loc_left_x_1 + (VB32DE_POS.myAmount + 1) * VB32DE_POS.Ys, myHdl, myS)
-        myOK = MyDrawLine(loc_result_x, loc_left_x_1,
-                          loc_result_x, loc_left_x_1 + (VB32DE_POS.myAmount + 1) * VB32DE_POS.Ys, myHdl, myS)
-        myOK = MyDrawLine(loc_Placing_x, loc_left_x_1,
-                          loc_Placing_x, loc_left_x_1 + (VB32DE_POS.myAmount + 1) * VB32DE_POS.Ys, myHdl, myS)
+        myOK = MyDrawLine(loc_left_x_4, loc_top_y,
+                          loc_left_x_4, loc_top_y + (VB32DE_POS.myAmount + 1) * VB32DE_POS.Ys, myHdl, myS)
+        myOK = MyDrawLine(loc_left_x_5, loc_top_y,
+                          loc_left_x_5, loc_top_y + (VB32DE_POS.myAmount + 1) * VB32DE_POS.Ys, myHdl, myS)
+        myOK = MyDrawLine(loc_result_x, loc_top_y,
+                          loc_result_x, loc_top_y + (VB32DE_POS.myAmount + 1) * VB32DE_POS.Ys, myHdl, myS)
+        myOK = MyDrawLine(loc_Placing_x, loc_top_y,
+                          loc_Placing_x, loc_top_y + (VB32DE_POS.myAmount + 1) * VB32DE_POS.Ys, myHdl, myS)
 
-        myOK = MyDrawLine(x_all_2, loc_left_x_1 - VB32DE_POS.Ys,
-                          x_all_2, loc_left_x_1 + (VB32DE_POS.myAmount + 2) * VB32DE_POS.Ys, myHdl, myS)
-        myOK = MyDrawLine(x_all_3, loc_left_x_1 - VB32DE_POS.Ys,
-                          x_all_3, loc_left_x_1 + (VB32DE_POS.myAmount + 2) * VB32DE_POS.Ys, myHdl, myS)
-        myOK = MyDrawLine(x_all_4, loc_left_x_1 - VB32DE_POS.Ys,
-                          x_all_4, loc_left_x_1 + (VB32DE_POS.myAmount + 2) * VB32DE_POS.Ys, myHdl, myS)
-        myOK = MyDrawLine(x_all_5, loc_left_x_1 - VB32DE_POS.Ys,
-                          x_all_5, loc_left_x_1 + (VB32DE_POS.myAmount + 2) * VB32DE_POS.Ys, myHdl, myS)
-        myOK = MyDrawLine(x_all_6, loc_left_x_1 - VB32DE_POS.Ys,
-                          x_all_6, loc_left_x_1 + (VB32DE_POS.myAmount + 2) * VB32DE_POS.Ys, myHdl, myS)
+        myOK = MyDrawLine(x_all_2, loc_top_y - VB32DE_POS.Ys,
+                          x_all_2, loc_top_y + (VB32DE_POS.myAmount + 2) * VB32DE_POS.Ys, myHdl, myS)
+        myOK = MyDrawLine(x_all_3, loc_top_y - VB32DE_POS.Ys,
+                          x_all_3, loc_top_y + (VB32DE_POS.myAmount + 2) * VB32DE_POS.Ys, myHdl, myS)
+        myOK = MyDrawLine(x_all_4, loc_top_y - VB32DE_POS.Ys,
+                          x_all_4, loc_top_y + (VB32DE_POS.myAmount + 2) * VB32DE_POS.Ys, myHdl, myS)
+        myOK = MyDrawLine(x_all_5, loc_top_y - VB32DE_POS.Ys,
+                          x_all_5, loc_top_y + (VB32DE_POS.myAmount + 2) * VB32DE_POS.Ys, myHdl, myS)
+        myOK = MyDrawLine(x_all_6, loc_top_y - VB32DE_POS.Ys,
+                          x_all_6, loc_top_y + (VB32DE_POS.myAmount + 2) * VB32DE_POS.Ys, myHdl, myS)
 
         JANlogo.x_left = 10.5
         JANlogo.y_bott = 14.85
@@ -782,20 +782,20 @@ Public Class postscript_32_deals
         yTop = 0
         yBottom = (VB32DE_POS.myAmount + 1) * VB32DE_POS.Ys
 
-        myOK = MyDrawLine(loc_date_left_x, loc_left_x_1 + yTop,
-                          loc_date_left_x, loc_left_x_1 + yBottom, myHdl, myThinS)
-        myOK = MyDrawLine(loc_vuln_left_x, loc_left_x_1 + yTop,
-                          loc_vuln_left_x, loc_left_x_1 + yBottom, myHdl, myThinS)
-        myOK = MyDrawLine(loc_NS_left_x, loc_left_x_1 + yTop,
-                          loc_NS_left_x, loc_left_x_1 + yBottom, myHdl, myThinS)
-        myOK = MyDrawLine(loc_EW_left_x, loc_left_x_1 + yTop,
-                          loc_EW_left_x, loc_left_x_1 + yBottom, myHdl, myThinS)
-        myOK = MyDrawLine(loc_by_left_x, loc_left_x_1 + yTop,
-                          loc_by_left_x, loc_left_x_1 + yBottom, myHdl, myThinS)
-        myOK = MyDrawLine(loc_lead_left_x, loc_left_x_1 + yTop,
-                          loc_lead_left_x, loc_left_x_1 + yBottom, myHdl, myThinS)
-        myOK = MyDrawLine(loc_All_left_x, loc_left_x_1 + yTop,
-                          loc_All_left_x, loc_left_x_1 + yBottom, myHdl, myThinS)
+        myOK = MyDrawLine(loc_date_left_x, loc_top_y + yTop,
+                          loc_date_left_x, loc_top_y + yBottom, myHdl, myThinS)
+        myOK = MyDrawLine(loc_vuln_left_x, loc_top_y + yTop,
+                          loc_vuln_left_x, loc_top_y + yBottom, myHdl, myThinS)
+        myOK = MyDrawLine(loc_NS_left_x, loc_top_y + yTop,
+                          loc_NS_left_x, loc_top_y + yBottom, myHdl, myThinS)
+        myOK = MyDrawLine(loc_EW_left_x, loc_top_y + yTop,
+                          loc_EW_left_x, loc_top_y + yBottom, myHdl, myThinS)
+        myOK = MyDrawLine(loc_by_left_x, loc_top_y + yTop,
+                          loc_by_left_x, loc_top_y + yBottom, myHdl, myThinS)
+        myOK = MyDrawLine(loc_lead_left_x, loc_top_y + yTop,
+                          loc_lead_left_x, loc_top_y + yBottom, myHdl, myThinS)
+        myOK = MyDrawLine(loc_All_left_x, loc_top_y + yTop,
+                          loc_All_left_x, loc_top_y + yBottom, myHdl, myThinS)
 
 
         PrintLine(myHdl, "%short ticks lines vertically")
@@ -808,11 +808,11 @@ Public Class postscript_32_deals
             yTop = k_pno * VB32DE_POS.Ys
             yBottom = yTop - (VB32DE_POS.Ys / 3)
             For k_tick = 0 To 15
-                mypage = k_tick * myOff + loc_Placing_x
+                x_tick = k_tick * myOff + loc_Placing_x
                 If k_tick <= 3 And k_pno = VB32DE_POS.myAmount + 2 Then
                 Else
-                    myOK = MyDrawLine(mypage, loc_left_x_1 + yTop,
-                                      mypage, loc_left_x_1 + yBottom, myHdl, myThinS)
+                    myOK = MyDrawLine(x_tick, loc_top_y + yTop,
+                                      x_tick, loc_top_y + yBottom, myHdl, myThinS)
 
                 End If
             Next k_tick
@@ -832,23 +832,23 @@ Public Class postscript_32_deals
         ' down. myRef of -2 puts them at loc_left_x_4.
         current_y = VB32DE_POS.Ys * (1.5 + VB32DE_POS.myAmount)
 
-        myOK = MyMoveToPoint(loc_left_x_5 + myRef, loc_left_x_1 + current_y, myHdl)
+        myOK = MyMoveToPoint(loc_left_x_5 + myRef, loc_top_y + current_y, myHdl)
 
         mystr = "(Bridge is like sex: When it's good, it's excellent; when it's bad, it's still swell!) " & " show" & vbCrLf
         PrintLine(myHdl, mystr)
 
         current_y = VB32DE_POS.Ys * (1.5 + VB32DE_POS.myAmount) + 0.23
-        myOK = MyMoveToPoint(loc_left_x_5 + myRef, loc_left_x_1 + current_y, myHdl)
+        myOK = MyMoveToPoint(loc_left_x_5 + myRef, loc_top_y + current_y, myHdl)
         mystr = "(The ultimate in bridge is learning to play with your wife. Per L Lundberg (Home Champion)) show" & vbCrLf
         PrintLine(myHdl, mystr)
 
         current_y = VB32DE_POS.Ys * (1.5 + VB32DE_POS.myAmount) + 0.46
-        myOK = MyMoveToPoint(loc_left_x_5 + myRef, loc_left_x_1 + current_y, myHdl)
+        myOK = MyMoveToPoint(loc_left_x_5 + myRef, loc_top_y + current_y, myHdl)
         mystr = "(The similarity between sex and bridge is: Either you must have a good partner or an excellent hand!) show" & vbCrLf
         PrintLine(myHdl, mystr)
 
         current_y = VB32DE_POS.Ys * (1.5 + VB32DE_POS.myAmount) + 0.805
-        myOK = MyMoveToPoint(loc_left_x_5 + myRef, loc_left_x_1 + current_y, myHdl)
+        myOK = MyMoveToPoint(loc_left_x_5 + myRef, loc_top_y + current_y, myHdl)
 
 
         If VB32DE_POS.Deals_28Form Then
@@ -868,7 +868,7 @@ Public Class postscript_32_deals
 
         myRef = 0.1
         myOK = MyMoveToPoint(loc_left_x_4 + myRef,
-                                 loc_left_x_1 - VB32DE_POS.Ys - 0.15, myHdl)
+                                 loc_top_y - VB32DE_POS.Ys - 0.15, myHdl)
         If VB32DE_POS.bIsBos Then
             mystr = "VELTAZO's converted deal file " & VB32DE_POS.sFileBody &
                     " is used with a topscore of " &
@@ -888,7 +888,7 @@ Public Class postscript_32_deals
         myRef = myOff * VB32DE_POS.OffFactor + myTopOff
 
         myOK = MyMoveToPoint(loc_left_x_5 + myRef,
-                          loc_left_x_1 + VB32DE_POS.Ys - VB32DE_POS.UP, myHdl)
+                          loc_top_y + VB32DE_POS.Ys - VB32DE_POS.UP, myHdl)
 
 
         mystr = "(#)"
@@ -901,45 +901,45 @@ Public Class postscript_32_deals
         PrintLine(myHdl, mystr)
 
 
-        myOK = MyMoveToPoint((loc_result_x + loc_Placing_x) / 2.0, loc_left_x_1 - VB32DE_POS.UP + VB32DE_POS.Ys, myHdl)
+        myOK = MyMoveToPoint((loc_result_x + loc_Placing_x) / 2.0, loc_top_y - VB32DE_POS.UP + VB32DE_POS.Ys, myHdl)
 
         mystr = "/phrase {(Score)} def phrase currentpoint pop phrase stringwidth pop" &
                                                 " 2 div neg add currentpoint exch pop moveto show" & vbCrLf
         PrintLine(myHdl, mystr)
 
-        myOK = MyMoveToPoint((loc_Placing_x + x_all_2) / 2.0, loc_left_x_1 - VB32DE_POS.UP + VB32DE_POS.Ys, myHdl)
+        myOK = MyMoveToPoint((loc_Placing_x + x_all_2) / 2.0, loc_top_y - VB32DE_POS.UP + VB32DE_POS.Ys, myHdl)
 
         mystr = "/phrase {(NS-MP)} def phrase currentpoint pop phrase stringwidth pop" &
                                                 " 2 div neg add currentpoint exch pop moveto show" & vbCrLf
         PrintLine(myHdl, mystr)
 
         ' The A–D captions sit in the row above the grid (no + Ys), centred on their columns.
-        myOK = MyMoveToPoint((x_all_2 + x_all_3) / 2.0, loc_left_x_1 - VB32DE_POS.UP, myHdl)
+        myOK = MyMoveToPoint((x_all_2 + x_all_3) / 2.0, loc_top_y - VB32DE_POS.UP, myHdl)
 
         mystr = "/phrase {(A)} def phrase currentpoint pop phrase stringwidth pop" &
                                                 " 2 div neg add currentpoint exch pop moveto show" & vbCrLf
         PrintLine(myHdl, mystr)
 
-        myOK = MyMoveToPoint((x_all_3 + x_all_4) / 2.0, loc_left_x_1 - VB32DE_POS.UP, myHdl)
+        myOK = MyMoveToPoint((x_all_3 + x_all_4) / 2.0, loc_top_y - VB32DE_POS.UP, myHdl)
 
         mystr = "/phrase {(B)} def phrase currentpoint pop phrase stringwidth pop" &
                                                 " 2 div neg add currentpoint exch pop moveto show" & vbCrLf
         PrintLine(myHdl, mystr)
 
-        myOK = MyMoveToPoint((x_all_4 + x_all_5) / 2.0, loc_left_x_1 - VB32DE_POS.UP, myHdl)
+        myOK = MyMoveToPoint((x_all_4 + x_all_5) / 2.0, loc_top_y - VB32DE_POS.UP, myHdl)
 
         mystr = "/phrase {(C)} def phrase currentpoint pop phrase stringwidth pop" &
                                                 " 2 div neg add currentpoint exch pop moveto show" & vbCrLf
         PrintLine(myHdl, mystr)
 
-        myOK = MyMoveToPoint((x_all_5 + x_all_6) / 2.0, loc_left_x_1 - VB32DE_POS.UP, myHdl)
+        myOK = MyMoveToPoint((x_all_5 + x_all_6) / 2.0, loc_top_y - VB32DE_POS.UP, myHdl)
 
         mystr = "/phrase {(D)} def phrase currentpoint pop phrase stringwidth pop" &
                                                 " 2 div neg add currentpoint exch pop moveto show" & vbCrLf
         PrintLine(myHdl, mystr)
 
         ' The initials share the D column, one row lower, in the header row.
-        myOK = MyMoveToPoint((x_all_5 + x_all_6) / 2.0, loc_left_x_1 - VB32DE_POS.UP + VB32DE_POS.Ys, myHdl)
+        myOK = MyMoveToPoint((x_all_5 + x_all_6) / 2.0, loc_top_y - VB32DE_POS.UP + VB32DE_POS.Ys, myHdl)
 
         mystr = "/phrase {(" & cvAsciiToPsNotation(VB32DE_POS.ScoreKeeper) & ")} def phrase currentpoint " &
                           "pop phrase stringwidth pop" &
@@ -957,7 +957,7 @@ Public Class postscript_32_deals
 
 
             myOK = MyMoveToPoint(loc_left_x_5 + myRef,
-                                 loc_left_x_1 + current_y - VB32DE_POS.UP, myHdl)
+                                 loc_top_y + current_y - VB32DE_POS.UP, myHdl)
 
             mystr = "(" & VB6.Format(k_pno, "##") & ")"
             mystr = "/phrase {" & mystr & "} def phrase currentpoint pop phrase stringwidth pop" &
@@ -978,7 +978,7 @@ Public Class postscript_32_deals
 
         x_all = (loc_date_left_x + loc_vuln_left_x) / 2.0
         myOK = MyMoveToPoint(x_all,
-                                 loc_left_x_1 + VB32DE_POS.Ys - VB32DE_POS.UP, myHdl)
+                                 loc_top_y + VB32DE_POS.Ys - VB32DE_POS.UP, myHdl)
         mystr = "(Deal)"
         mystr = "/phrase {" & mystr & "} def phrase currentpoint pop phrase stringwidth pop" &
         " 2 div neg add currentpoint exch pop moveto show" & vbCrLf
@@ -987,7 +987,7 @@ Public Class postscript_32_deals
 
         x_all = (loc_vuln_left_x + loc_NS_left_x) / 2.0
         myOK = MyMoveToPoint(x_all,
-                                 loc_left_x_1 + VB32DE_POS.Ys - VB32DE_POS.UP, myHdl)
+                                 loc_top_y + VB32DE_POS.Ys - VB32DE_POS.UP, myHdl)
         mystr = "(Vuln.)"
         mystr = "/phrase {" & mystr & "} def phrase currentpoint pop phrase stringwidth pop" &
         " 2 div neg add currentpoint exch pop moveto show" & vbCrLf
@@ -995,7 +995,7 @@ Public Class postscript_32_deals
 
         x_all = (loc_NS_left_x + loc_EW_left_x) / 2.0
         myOK = MyMoveToPoint(x_all,
-                                 loc_left_x_1 + VB32DE_POS.Ys - VB32DE_POS.UP, myHdl)
+                                 loc_top_y + VB32DE_POS.Ys - VB32DE_POS.UP, myHdl)
 
         mystr = "(Contract)"
         mystr = "/phrase {" & mystr & "} def phrase currentpoint pop phrase stringwidth pop" &
@@ -1004,7 +1004,7 @@ Public Class postscript_32_deals
 
         x_all = (loc_EW_left_x + loc_by_left_x) / 2.0
         myOK = MyMoveToPoint(x_all,
-                                 loc_left_x_1 + VB32DE_POS.Ys - VB32DE_POS.UP, myHdl)
+                                 loc_top_y + VB32DE_POS.Ys - VB32DE_POS.UP, myHdl)
 
         mystr = "(X   XX)"
         mystr = "/phrase {" & mystr & "} def phrase currentpoint pop phrase stringwidth pop" &
@@ -1013,7 +1013,7 @@ Public Class postscript_32_deals
 
         x_all = (loc_by_left_x + loc_lead_left_x) / 2.0
         myOK = MyMoveToPoint(x_all,
-                                 loc_left_x_1 + VB32DE_POS.Ys - VB32DE_POS.UP, myHdl)
+                                 loc_top_y + VB32DE_POS.Ys - VB32DE_POS.UP, myHdl)
 
         mystr = "(By)"
         mystr = "/phrase {" & mystr & "} def phrase currentpoint pop phrase stringwidth pop" &
@@ -1022,7 +1022,7 @@ Public Class postscript_32_deals
 
         x_all = (loc_lead_left_x + loc_All_left_x) / 2.0
         myOK = MyMoveToPoint(x_all,
-                                 loc_left_x_1 + VB32DE_POS.Ys - VB32DE_POS.UP, myHdl)
+                                 loc_top_y + VB32DE_POS.Ys - VB32DE_POS.UP, myHdl)
 
         mystr = "(Lead)"
         mystr = "/phrase {" & mystr & "} def phrase currentpoint pop phrase stringwidth pop" &
@@ -1031,7 +1031,7 @@ Public Class postscript_32_deals
 
         x_all = (loc_All_left_x + loc_result_x) / 2.0
         myOK = MyMoveToPoint(x_all,
-                                 loc_left_x_1 + VB32DE_POS.Ys - VB32DE_POS.UP, myHdl)
+                                 loc_top_y + VB32DE_POS.Ys - VB32DE_POS.UP, myHdl)
 
         mystr = "(Result)"
         mystr = "/phrase {" & mystr & "} def phrase currentpoint pop phrase stringwidth pop" &
@@ -1040,7 +1040,7 @@ Public Class postscript_32_deals
 
         x_all = (loc_left_x_5 + loc_left_x_4) / 2.0
         myOK = MyMoveToPoint(x_all,
-                                 loc_left_x_1 + VB32DE_POS.Ys - VB32DE_POS.UP, myHdl)
+                                 loc_top_y + VB32DE_POS.Ys - VB32DE_POS.UP, myHdl)
 
         mystr = "(Placing)"
         mystr = "/phrase {" & mystr & "} def phrase currentpoint pop phrase stringwidth pop" &
@@ -1080,14 +1080,14 @@ Public Class postscript_32_deals
             current_y = current_y + VB32DE_POS.Ys
 
             myOK = MyMoveToPoint(xToPoint_1,
-                                 loc_left_x_1 + current_y - VB32DE_POS.UP, myHdl)
+                                 loc_top_y + current_y - VB32DE_POS.UP, myHdl)
 
             mystr = "/phrase {" & myDealerS & "} def phrase currentpoint pop phrase stringwidth pop" &
             " 2 div neg add currentpoint exch pop moveto show" & vbCrLf
             PrintLine(myHdl, mystr)
 
             myOK = MyMoveToPoint(xToPoint_2,
-                                 loc_left_x_1 + current_y - VB32DE_POS.UP, myHdl)
+                                 loc_top_y + current_y - VB32DE_POS.UP, myHdl)
             mystr = "/phrase {" & myVulnS & "} def phrase currentpoint pop phrase stringwidth pop" &
             " 2 div neg add currentpoint exch pop moveto show" & vbCrLf
             PrintLine(myHdl, mystr)
@@ -1104,7 +1104,7 @@ Public Class postscript_32_deals
 
         ' For 24 deals (Ys 0.8), loc_y_add is loc_y_start + 1.95 and the centre is loc_y_start +
         ' 0.975.
-        loc_y_start = loc_left_x_1 + 2 * (VB32DE_POS.Ys) - 0.05
+        loc_y_start = loc_top_y + 2 * (VB32DE_POS.Ys) - 0.05
         loc_y_add = loc_y_start + 2 * VB32DE_POS.Ys + 0.35
 
         loc_y_center = (loc_y_start + loc_y_add) / 2.0
@@ -1117,10 +1117,10 @@ Public Class postscript_32_deals
         ' so the bound is exact.
         For k_pno = 0 To VB32DE_POS.myAmount / 4 - 1
 
-            current_y = loc_left_x_1 + (2 + 4 * k_pno) * VB32DE_POS.Ys + x_all_add_1
+            current_y = loc_top_y + (2 + 4 * k_pno) * VB32DE_POS.Ys + x_all_add_1
 
             myOK = MyEmptyRectangle(loc_left_x_3, current_y,
-                             2 * x_all_1, 2 * VB32DE_POS.Ysg, myHdl, resulT)
+                             2 * x_all_1, 2 * VB32DE_POS.Ysg, myHdl, myMidS)
 
 
             iDealNo = iDealNo + 4
@@ -1153,7 +1153,7 @@ Public Class postscript_32_deals
         x_abcd = loc_left_x_5 - x_all_1 * 2
         x_abcd_off = 1.5 * x_all_1
 
-        loc_y_start = loc_left_x_1 + 2 * (VB32DE_POS.Ys) - 0.05
+        loc_y_start = loc_top_y + 2 * (VB32DE_POS.Ys) - 0.05
         loc_y_add = loc_y_start + 2 * VB32DE_POS.Ys + 0.35
 
         loc_y_center = (loc_y_start + loc_y_add) / 2.0
@@ -1218,16 +1218,16 @@ Public Class postscript_32_deals
             i_add_2 = 0.8
 
             For k_pno = 0 To 8
-                myOK = MyMoveToPoint(i_add_2 + (x_all_3 + x_all_4) / 2.0, y_list_off + loc_left_x_1 + k_pno * 0.6, myHdl)
+                myOK = MyMoveToPoint(i_add_2 + (x_all_3 + x_all_4) / 2.0, y_list_off + loc_top_y + k_pno * 0.6, myHdl)
                 mystr = "(" & VB32DE_POS.plNames(k_pno) & ") show" & vbCrLf
                 PrintLine(myHdl, mystr)
                 ' Row 0 is the caption, so it gets no boxes; rows sit 0.6 apart from y_list_off.
                 ' The second box is drawn from x_all_6 with negated sizes.
                 If k_pno <> 0 Then
-                    myOK = MyEmptyRectangle(i_add + x_all_5, y_list_off + loc_left_x_1 + k_pno * 0.6,
+                    myOK = MyEmptyRectangle(i_add + x_all_5, y_list_off + loc_top_y + k_pno * 0.6,
                                             x_all_1 * 0.8, -x_all_1 * 0.8, myHdl)
 
-                    myOK = MyEmptyRectangle(x_all_6, y_list_off + loc_left_x_1 + k_pno * 0.6,
+                    myOK = MyEmptyRectangle(x_all_6, y_list_off + loc_top_y + k_pno * 0.6,
                                             -x_all_1 * 0.8, -x_all_1 * 0.8, myHdl)
 
 
