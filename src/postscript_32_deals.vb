@@ -679,17 +679,17 @@ Public Class postscript_32_deals
         ' follows the current culture and may write a decimal comma, which PostScript would not
         ' read as one number, so any comma becomes a period. myS is used for wide lines and
         ' myThinS for thin ones; myMidS goes to the group boxes below.
-        myS = VB6.Format((0.1 * (Fix(18.925196850393704))), "#0.0")
+        myS = VB6.Format((0.1 * (Fix(0.5 + 0.065 * 720 / InchInCm))), "#0.0")
         iPos = InStr(myS, ",")
         If iPos > 0 Then
             Mid(myS, iPos, 1) = "."
         End If
-        myMidS = VB6.Format((0.1 * (Fix(13.255905511811022))), "#0.0")
+        myMidS = VB6.Format((0.1 * (Fix(0.5 + 0.045 * 720 / InchInCm))), "#0.0")
         iPos = InStr(myMidS, ",")
         If iPos > 0 Then
             Mid(myMidS, iPos, 1) = "."
         End If
-        myThinS = VB6.Format((0.1 * (Fix(6.169291338582677))), "#0.0")
+        myThinS = VB6.Format((0.1 * (Fix(0.5 + 0.02 * 720 / InchInCm))), "#0.0")
         iPos = InStr(myThinS, ",")
         If iPos > 0 Then
             Mid(myThinS, iPos, 1) = "."
@@ -1411,9 +1411,9 @@ Public Class postscript_32_deals
 
 
         ' Board rows always share 19.2 units of height. Ys is 0.8 for 24 deals, about 0.6857 for
-        ' 28, 0.6 for 32 and about 0.5333 for 36. Ysg scales the same way and equals YsgC32 at 32
-        ' deals. iAm must not be 0.
-        VB32DE_POS.Ys = 19.2 / iAm
+        ' 28, 0.6 for 32 and about 0.5333 for 36, equal to YsC32 at 32 deals. Ysg scales the same
+        ' way and equals YsgC32 at 32 deals. iAm must not be 0.
+        VB32DE_POS.Ys = 32 * VB32DE_POS.YsC32 / iAm
         VB32DE_POS.Ysg = 32 * VB32DE_POS.YsgC32 / iAm
 
         ' Form_Initialize reaches here before Load has filled cboStartDeal, and CInt of an

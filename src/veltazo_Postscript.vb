@@ -159,7 +159,7 @@ Public Module veltazo_Postscript
         sToPS = sToPS & myBezier(bEz)
         bEz.newPath = False
         bEz.y2r = 11.0457 * iNp.He / 140 : bEz.x2r = 0
-        bEz.y3r = 20 * iNp.He / 140 : bEz.x3r = -7.8350124999999995 * iNp.He / 140
+        bEz.y3r = 20 * iNp.He / 140 : bEz.x3r = (9.6649875 - 17.5) * iNp.He / 140
         bEz.x4r = -17.5 * iNp.He / 140 : bEz.y4r = 20 * iNp.He / 140
         sToPS = sToPS & myBezier(bEz) & vbCrLf
         bEz.x2r = -9.6649875 * iNp.He / 140 : bEz.y2r = 0
@@ -167,7 +167,7 @@ Public Module veltazo_Postscript
         bEz.x4r = -17.5 * iNp.He / 140 : bEz.y4r = -20 * iNp.He / 140
         sToPS = sToPS & myBezier(bEz)
         bEz.y2r = -11.0457 * iNp.He / 140 : bEz.x2r = 0
-        bEz.y3r = -20 * iNp.He / 140 : bEz.x3r = 7.8350124999999995 * iNp.He / 140
+        bEz.y3r = -20 * iNp.He / 140 : bEz.x3r = (17.5 - 9.6649875) * iNp.He / 140
         bEz.x4r = 17.5 * iNp.He / 140 : bEz.y4r = -20 * iNp.He / 140
         sToPS = sToPS & myBezier(bEz) & vbCrLf
         lnP.x2r = -34.5 * iNp.He / 140 : lnP.y2r = 0
@@ -299,21 +299,21 @@ Public Module veltazo_Postscript
         lnP.X1 = bEz.X1 : lnP.Y1 = bEz.Y1
         ' Four quarter arcs of radius 30 return to the start point. 16.56855 is 0.5523·30, the
         ' usual Bézier approximation of a quarter circle, and 13.43145 is 30 minus that.
-        bEz.x2r = 16.568550000000002 * iNp.He / JaHE : bEz.y2r = 0
+        bEz.x2r = (30 - 13.43145) * iNp.He / JaHE : bEz.y2r = 0
         bEz.x3r = 30 * iNp.He / JaHE : bEz.y3r = 13.43145 * iNp.He / JaHE
         bEz.x4r = 30 * iNp.He / JaHE : bEz.y4r = 30 * iNp.He / JaHE
         bEz.newPath = True
         sToPS = sToPS & myBezier(bEz)
         bEz.newPath = False
-        bEz.y2r = 16.568550000000002 * iNp.He / JaHE : bEz.x2r = 0
+        bEz.y2r = (30 - 13.43145) * iNp.He / JaHE : bEz.x2r = 0
         bEz.y3r = 30 * iNp.He / JaHE : bEz.x3r = -13.43145 * iNp.He / JaHE
         bEz.x4r = -30 * iNp.He / JaHE : bEz.y4r = 30 * iNp.He / JaHE
         sToPS = sToPS & myBezier(bEz) & vbCrLf
-        bEz.x2r = -16.568550000000002 * iNp.He / JaHE : bEz.y2r = 0
+        bEz.x2r = -(30 - 13.43145) * iNp.He / JaHE : bEz.y2r = 0
         bEz.x3r = -30 * iNp.He / JaHE : bEz.y3r = -13.43145 * iNp.He / JaHE
         bEz.x4r = -30 * iNp.He / JaHE : bEz.y4r = -30 * iNp.He / JaHE
         sToPS = sToPS & myBezier(bEz)
-        bEz.y2r = -16.568550000000002 * iNp.He / JaHE : bEz.x2r = 0
+        bEz.y2r = -(30 - 13.43145) * iNp.He / JaHE : bEz.x2r = 0
         bEz.y3r = -30 * iNp.He / JaHE : bEz.x3r = 13.43145 * iNp.He / JaHE
         bEz.x4r = 30 * iNp.He / JaHE : bEz.y4r = -30 * iNp.He / JaHE
         sToPS = sToPS & myBezier(bEz) & vbCrLf
@@ -1788,9 +1788,9 @@ L0:
         If bPortrait Then
             ' This left edge centres the scaled width on the page. For the example, (595 − 200)/2
             ' = 197.5.
-            sWdth2 = CStr(CShort(595 - scale3 * L0) / 2)
+            sWdth2 = CStr(CShort(pWidthPortrait - scale3 * L0) / 2)
         Else
-            sWdth2 = CStr(CShort(842 - scale3 * L0) / 2)
+            sWdth2 = CStr(CShort(pWidthLandscape - scale3 * L0) / 2)
         End If
         sHght2 = Replace(sHght2, ",", ".") : sWdth2 = Replace(sWdth2, ",", ".")
         BndBxY = CStr(CShort(H0 * scale3))
