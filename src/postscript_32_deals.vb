@@ -50,14 +50,8 @@ Public Class postscript_32_deals
         ' cboStartDeal is still empty here, so fSetSizes leaves the stop label alone.
         VB32DE_POS.bok = fSetSizes(VB32DE_POS.myAmount)
 
-
-        Dim l_month_offset As Int32
-
-        l_month_offset = 800 + 14
-
     End Sub
     Private Function fStart() As Boolean
-        Static i_include_filler As Int32
 
         bPortrait = True
 
@@ -82,7 +76,6 @@ Public Class postscript_32_deals
 
             VB32DE_POS.My_first_time = True
 
-            i_include_filler = 0
             VB32DE_POS.Startad = True
             VB32DE_POS.Printa_ut = True
 
@@ -141,9 +134,7 @@ Public Class postscript_32_deals
 
         Dim myLen As Int32
         Dim sCommand As String
-        Dim myMissingPath As String
         Dim sFileDLM As String
-        Dim sFilePBN As String
 
         On Error GoTo 0
 
@@ -171,9 +162,6 @@ Public Class postscript_32_deals
 
                 VB32DE_POS.bIsBos = True
 
-                sCommand = Params(3) & "\" & Params(1) & "\data\"
-                myMissingPath = myDelDouble(sCommand)
-
                 VB32DE_POS.sFileBody = Params(1)
 
                 ' Paths have the form Params(3)\Params(1)\data\Params(1)#Params(2).dlm; for
@@ -182,10 +170,6 @@ Public Class postscript_32_deals
                 sCommand = Params(3) & "\" & Params(1) & "\data\" &
                             Params(1) & "#" & Params(2) & ".dlm"
                 sFileDLM = myDelDouble(sCommand)
-
-                sCommand = Params(3) & "\" & Params(1) & "\data\" &
-                            Params(1) & "#" & Params(2) & ".pbn"
-                sFilePBN = myDelDouble(sCommand)
 
                 sCommand = Params(3) & "\" & Params(1) & "\dump\" &
                             Params(1) & "#" & Params(2) & "_WEBdata.txt"
@@ -212,10 +196,9 @@ Public Class postscript_32_deals
                     FileClose(myHdl)
                     ' Ends a last line without CrLf, so that myGetDataToEnd finds its end too.
                     resulT = resulT & vbCrLf
-                    sCommand = "From board="
-                    VB32DE_POS.iFirstDLM = myGetDataToEnd(resulT, sCommand, vbCrLf, False)
+                    VB32DE_POS.iFirstDLM = myGetDataToEnd(resulT, VB32DE_POS.sFR, vbCrLf, False)
 
-                    VB32DE_POS.iLastDLM = myGetDataToEnd(resulT, "To board=", vbCrLf, False)
+                    VB32DE_POS.iLastDLM = myGetDataToEnd(resulT, VB32DE_POS.sTo, vbCrLf, False)
                     ' Swapped so that iFirstDLM is never above iLastDLM.
                     If VB32DE_POS.iFirstDLM > VB32DE_POS.iLastDLM Then
                         myLen = VB32DE_POS.iFirstDLM
@@ -531,7 +514,7 @@ Public Class postscript_32_deals
         If mypageN > 0 Then
 
 
-            PrintLine(myHdl, "%%Page: " & CShort(mypageN) & " " & CShort(mypageN))
+            PrintLine(myHdl, "%%Page: " & mypageN & " " & mypageN)
         End If
 
         ' Skipped while HideRaster is True, which Form_Initialize sets. Otherwise it draws
@@ -762,17 +745,14 @@ Public Class postscript_32_deals
         JANlogo.RGB.fillBlue = 0.95
         JANlogo.RGB.fillGreen = 1.0
         JANlogo.RGB.fillRed = 0.95
-        Dim myFactor As Int32
-
-        myFactor = 275
 
         ' Five logos 2.7 apart starting at x 1.2 (1.2, 3.9, 6.6, 9.3, 12.0), all at y 27.5. Odd k
         ' uses the plain call and even k the White variant.
         For k = 1 To 5
             If k Mod 2 = 1 Then
-                myOK = KGBlogoToLineCenter(1.2 + (k - 1) * 2.7, myFactor / 10.0, 0 + 1.6, 0.15, myHdl)
+                myOK = KGBlogoToLineCenter(1.2 + (k - 1) * 2.7, 27.5, 1.6, 0.15, myHdl)
             Else
-                myOK = KGBlogoToLineCenterWhite(1.2 + (k - 1) * 2.7, myFactor / 10.0, 1.6, 0.15, myHdl)
+                myOK = KGBlogoToLineCenterWhite(1.2 + (k - 1) * 2.7, 27.5, 1.6, 0.15, myHdl)
             End If
 
         Next k

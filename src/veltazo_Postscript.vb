@@ -1179,8 +1179,6 @@ L0:
     ''' mypageN must hold the final count before this runs.
     ''' </summary>
     Public Function myFooter(ByRef iHdl As Integer, bdbg As Boolean) As Integer
-        Dim a As Boolean
-        a = bdbg
         myRoutine = "myFooter"
         On Error GoTo L0
         Dim sEndOfTxt As String
@@ -1198,7 +1196,7 @@ L0:
         ' Ctrl-D marks end of job for PostScript printers on a direct connection.
         sEndOfTxt = sEndOfTxt & vbCrLf & Chr(4)
         PrintLine(iHdl, sEndOfTxt)
-        If a Then PrintLine(iHdl, "(After made footer) msg ")
+        If bdbg Then PrintLine(iHdl, "(After made footer) msg ")
         myFooter = 1
         myRoutine = "successfully out of myfooter"
         Exit Function
@@ -1222,7 +1220,6 @@ L0:
     Public Function myHeader(ByRef iHdl As Integer, bdbg As Boolean, _
     Optional ByRef txt_csvX As String = "") As Integer
         Dim arrText() As String, bNoData As Boolean
-        Dim a As Boolean = bdbg
         myRoutine = "myHeader"
         On Error GoTo L0
         bNoData = IIf(txt_csvX = "", True, False)
@@ -1317,10 +1314,10 @@ L0:
         PrintLine(myHdl, "0.0 0.0 0.0 setrgbcolor ")
 
         'Diacritic redefinition
-        If a Then PrintLine(myHdl, "(Before diacritic redefinition) msg ")
+        If bdbg Then PrintLine(myHdl, "(Before diacritic redefinition) msg ")
         ' Must come before any text, because myMakeFonts output calls ReEncode with newcodes.
         myOK = mkDiacriticPostCode(iHdl)
-        If a Then PrintLine(myHdl, "(After diacritic redefinition) msg ")
+        If bdbg Then PrintLine(myHdl, "(After diacritic redefinition) msg ")
         myHeader = 1
         myRoutine = "successfully out of myheader"
         Exit Function
