@@ -44,17 +44,15 @@ Public Module VB32DE_POS
     Public Function splitBOScommandParameters(ByRef sCmd As String) As Boolean
         ' sample:
         ' "Option=Standard Event=Örebro Sports Hall 23/25 Oct 2015 Session=afternoon BOS=C:\FrontPrint\Data\handPrints"
-        Dim iPof, iLef, myLength As Integer
-        Dim iPevEn, iLev As Integer
-        Dim iPeSess, iLev2 As Integer
-        Dim iPeBOS, iLev3 As Integer
-        Dim iLenevenTextConst, i, iLenevenText As Integer
-        Dim iLenSessTextConst, iLenSessText As Integer
-        Dim iLenBosTextConst, iLenBosText As Integer
-        Dim iLenBosequalText As Integer
+        Dim iPof, myLength As Integer
+        Dim iPevEn As Integer
+        Dim iPeSess As Integer
+        Dim iPeBOS As Integer
+        Dim iLenevenTextConst, i As Integer
+        Dim iLenSessTextConst As Integer
+        Dim iLenBosTextConst As Integer
         Dim sWork, sTextPrint As String
-        Dim iLev4, iPeEn2 As Integer
-        Dim iPeHP As Integer, iLenHPText As Integer
+        Dim iPeEn2 As Integer
         Dim bTheHandPrintTextOption As Boolean = False
 
         ' These are the lengths of "Event=", "Session=" and "BOS=". They must match the key texts

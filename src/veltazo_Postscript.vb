@@ -137,7 +137,7 @@ Public Module veltazo_Postscript
     ''' turned into text and a decimal comma becomes a period.
     ''' </summary>
     Public Function JANNElogoFirstversion(ByRef iNp As JANmodel, ByRef ihdlJA As Integer) As Integer
-        Dim bF As Boolean, myX As Double, myY As Double, LnWstr, strC As String, iPos, ii As Integer
+        Dim strC As String, iPos, ii As Integer
         Dim sToPS As String = ""
         bEz.newPath = False : lnP.newPath = False
         lnP.lW = 0.0001 : bEz.lW = 0.0001
@@ -235,9 +235,8 @@ Public Module veltazo_Postscript
     ''' factor of 0.02, so the 30-unit arcs get a 0.6 cm radius.
     ''' </summary>
     Public Function JANNElogo(ByRef iNp As JANmodel, ByRef ihdlJA As Integer) As Integer
-        Dim strC As String, ii, jj As Integer
-        Dim bF As Boolean, myX As Double, myY As Double, LnWstr As String
-        Dim strC2, strC3, strC4 As String, bColor As Boolean
+        Dim strC As String, ii As Integer
+        Dim bColor As Boolean
         Dim sToPS As String = ""
         bEz.newPath = False : lnP.newPath = False
         lnP.lW = 0.0001 : bEz.lW = 0.0001
@@ -385,7 +384,7 @@ Public Module veltazo_Postscript
     ''' so they are not flipped and y grows upward.
     ''' </summary>
     Public Function myBezier(ByRef posB As BezModel) As String
-        Dim strWI, strX1, strX2, strX3, strX4 As String
+        Dim strX1, strX2, strX3, strX4 As String
         Dim strY1, strY2, strY3, strY4, sToPS As String
         If posB.newPath Then
             currentX = posB.X1 : currentY = posB.Y1
@@ -409,7 +408,7 @@ Public Module veltazo_Postscript
     ''' </summary>
     Public Function myLine(ByRef posL As LineModel) As String
 
-        Dim strWI, strX1, strX2, strY1, strY2 As String
+        Dim strX1, strX2, strY1, strY2 As String
         Dim sToPS As String
         If posL.newPath Then
             currentX = posL.X1 : currentY = posL.Y1
@@ -426,8 +425,8 @@ Public Module veltazo_Postscript
     ''' Angles are in degrees, as arc expects. mPiD180 converts them for Cos and Sin.
     ''' </summary>
     Public Function myCircleArc(ByRef ciL As circleModel) As String
-        Dim strWI, strX1, strXR As String
-        Dim strY1, strYR, sToPS As String
+        Dim strX1, strXR As String
+        Dim strY1, sToPS As String
         strX1 = cmTostring(ciL.Xc, True) : strY1 = cmTostring(ciL.Yc, True)
         strXR = cmTostring(ciL.r, True)
         currentX = ciL.Xc + ciL.r * Cos(mPiD180 * ciL.toAn)
@@ -637,7 +636,7 @@ Public Module veltazo_Postscript
     Public Function cvAsciiToPsNotation(ByRef MyInStr As String) As String
         On Error GoTo L0
         myRoutine = "cvAsciiToPsNotation="
-        Dim ii, [iS], iPos As Integer, str2B As String
+        Dim ii, [iS], iPos As Integer
         Dim str2A As String
         str2A = MyInStr
         BugPlace = "001"
@@ -792,7 +791,7 @@ L0:
     Optional ByRef LWpointX As Object = Nothing, _
     Optional ByRef myFillx As Object = Nothing) As Boolean
         Dim strX1, strY1, strC, strWi As String, iPos As Integer, strF As String
-        Dim strXR, strXL, strYU, strYD As String
+        Dim strXR, strYU As String
         If IsNothing(LWpointX) Then
             strWi = "0.5"
         Else
@@ -863,8 +862,8 @@ L0:
     Public Function myCompassArrow(ByRef x As Double, ByRef Y As Double, ByRef XW As Double, _
     ByRef YH As Double, ByRef iHdl As Integer, _
     Optional ByRef LWpointX As Object = Nothing) As Integer
-        Dim strC, strX1, strX2, strX3, strX4, strX8, strX9, strY1, strY2, strY3 As String, strLWi As String
-        Dim strY4, strY5, strY6, strY7, strY8, strY9 As String
+        Dim strC, strX1, strX2, strX4, strX8, strX9, strY1, strY2, strY3 As String, strLWi As String
+        Dim strY4, strY8, strY9 As String
         On Error GoTo 0
         If IsNothing(LWpointX) Then
             strLWi = "0.5"
@@ -952,8 +951,8 @@ L0:
     ''' type differ from mtOld, so mtOld must always match the font last written.
     ''' </summary>
     Public Function myWriteR(ByRef mT As TextModel, Optional ByRef iHdl As Integer = 0) As Integer
-        Dim strC, strX, strY, mText, strF As String, strY1, strASize As String
-        Dim StrL As String, strW, strDebug, strR As String
+        Dim strX, strY, mText, strF As String
+        Dim strW, strR As String
         Dim Savem As String
         Savem = myRoutine
         myRoutine = "mywriteR"
@@ -979,8 +978,8 @@ L0:
 
     Public Function myWriteOld(ByRef mT As TextModel, Optional ByRef iHdl As Integer = 0)
         myRoutine = "mywriteold"
-        Dim strC, strX, strY, mText, strF As String, strY1, strASize As String
-        Dim StrL As String, strW, strD, strDebug, strR As String
+        Dim strX, strY, mText, strF As String
+        Dim strW, strR As String
         mText = mT.mTxt
         strX = cmTostring(mT.mXX, True) : strY = cmTostring(mT.mYY, mT.bFromBottom)
         strW = cmTostring(mT.lW, True) : strF = cmTostring(mT.Size, True)
@@ -1029,8 +1028,8 @@ L0:
     ''' </summary>
     Public Function myWriteOutline(ByRef mT As TextModel, _
     Optional ByRef iHdl As Integer = 0)
-        Dim strC, strX, strY, mText, strF As String, strY1, strASize As String
-        Dim StrL As String, strW, strD, strDebug, strR As String
+        Dim strC, strX, strY, mText, strF As String
+        Dim strW, strR As String
         Dim Savem As String
         Savem = myRoutine
         myRoutine = "mywriteoutline"
@@ -1078,9 +1077,9 @@ L0:
     ''' written once.
     ''' </summary>
     Public Function myWrite(ByRef mT As TextModel, ByRef bDebugMW As Boolean) As Integer
-        Dim strC, strX, strY, strF As String, strY1 As String, strASize As String
-        Dim StrL As String, strW, strD, mText, strDebug, strR As String
-        Dim ii, jj, iPos As Integer, mArray() As String, newY As Double, mTextW() As String
+        Dim strX, strY, strF As String
+        Dim strW, mText, strR As String
+        Dim ii, jj As Integer, mArray() As String, newY As Double, mTextW() As String
         Dim Savem As String
         Savem = myRoutine
         myRoutine = "myWrite " & Savem
@@ -1223,7 +1222,7 @@ L0:
         myRoutine = "myHeader"
         On Error GoTo L0
         bNoData = IIf(txt_csvX = "", True, False)
-        Dim ii As Integer, Ans As String, iComma As Integer
+        Dim Ans As String, iComma As Integer
         If Not bNoData Then
             ReDim Preserve arrText(1)
             Ans = txt_csvX
@@ -1243,8 +1242,7 @@ L0:
             arrText(3) = " No data given by starting program"
             arrText(4) = " No data given by starting program"
         End If
-        Dim sZcstring, strRGB, strX, strY, strF, strW As String
-        Dim strD, strSizeA As String
+        Dim sZcstring As String
         sZcstring = "%!PS-Adobe-3.0" & vbCrLf
         If bNoData Then
             sZcstring = sZcstring & "%%Title: Guidecard document" & vbCrLf
@@ -1725,11 +1723,11 @@ L0:
         While FileLen(sLogoFilePS) = 0
             Application.DoEvents()
         End While
-        Dim myLenF As Integer, fSNR As Integer, startI As Integer, stopI As Integer
+        Dim myLenF As Integer, fSNR As Integer
         myLenF = FileLen(sLogoFilePS)
-        Dim im2Str As String = Space(myLenF), MyString As String, MyEndString As String, iLen As Integer, iEndL As Integer
-        Dim k1, k2, k3, k5, k6 As Integer, H0, L0 As Integer, scale1, scale2, scale3 As Double, k7, k8, k9, k4, k10 As Integer
-        Dim sMyWH, BndBxY, BndBxX, sNewBndBox, lByTxt1, lByTxt2, sFractY2 As String
+        Dim im2Str As String = Space(myLenF), MyString As String, MyEndString As String
+        Dim k1, k2, k3, k6 As Integer, H0, L0 As Integer, scale1, scale2, scale3 As Double, k7, k8, k9 As Integer
+        Dim sMyWH, BndBxY, sNewBndBox, lByTxt1, lByTxt2, sFractY2 As String
         Dim sFractX2, sWdth2, sHght2 As String
         fSNR = FreeFile()
         FileOpen(fSNR, sLogoFilePS, OpenMode.Binary)
@@ -1848,7 +1846,6 @@ L0:
     ''' characters. It is replaced by the single letter so that cvAsciiToPsNotation can map it.
     ''' </summary>
     Public Function fChangeScandicUnicodeToAcsii(ByVal sIn As String) As String
-        Dim bF As Boolean = False
         Dim sFrom, sTo As String
         Dim sOut As String
         sOut = sIn

@@ -6,7 +6,7 @@ Public Module veltazo_realCommon
     ''' DONT USE THIS VERSION
     ''' </summary>
     Function iiCalcGreatestCommonDivisor(ByRef ii As Decimal, ByRef jj As Decimal) As Decimal
-        Dim r As Decimal, r1 As Decimal, q As Decimal, r2 As Decimal, i1 As Decimal, j1 As Decimal, i2 As Decimal, t As Decimal, valueError As Decimal
+        Dim r As Decimal, r1 As Decimal, r2 As Decimal, t As Decimal
         ' ii and jj are copied, so the caller's values are not changed.
         Dim i As Decimal = ii
         Dim j As Decimal = jj
@@ -40,7 +40,7 @@ Public Module veltazo_realCommon
     '''  split the command line on parameters
     ''' </summary>
     Function SplitCommandParameters(ByRef sCmd As String, ByRef sCH As String) As Boolean
-        Dim i As Integer, ii As Integer, j As Integer, sCdd As String, sParamsLPack() As String, k As Integer, bOK As Boolean, bChr34 As Boolean
+        Dim i As Integer, j As Integer, sCdd As String, sParamsLPack() As String, k As Integer, bOK As Boolean
         ' Static keeps the advice to one message per program run.
         Static bNag As Boolean
         If Not bNag Then
@@ -563,7 +563,7 @@ err:
     ''' returns the lowest nonnegative but not zero from the input array
     ''' </summary>
     Function myMinPositiveButNotZero(ByRef arr() As Integer) As Integer
-        Dim nim As Integer, nemm As Integer, ii As Integer, j As Integer, k As Integer, bErr As Boolean
+        Dim nim As Integer, nemm As Integer, ii As Integer, k As Integer, bErr As Boolean
         '
         myRoutine = "myminpositivebutnotzero"
         nim = LBound(arr)
@@ -759,7 +759,6 @@ BSErr:
     Public Function CenterForm(ByRef frmParent As Form, ByRef frmChild As Form) As Boolean
         ' ask the child form to change its position to be in the center
         ' relative to the position of the parent form being passed in.
-        Dim iParentCenterX As Single, iParentCenterY As Single
         Dim iTopPos As Single, iLeftPos As Single
 
         ' this is based in twips
@@ -840,7 +839,7 @@ BSErr:
 
     Public Function myGetDataToEnd(ByRef searchedString As String, ByRef searchFor As String, _
                   ByRef endString As String, Optional ByRef bKeepCase As Boolean = False) As String
-        Dim bFOund As Boolean, p As Integer, p1 As Integer, p2 As Integer, ss As String
+        Dim p As Integer, p1 As Integer, p2 As Integer
         Dim v1 As String, v2 As String, v3 As String
 
         On Error GoTo 0
@@ -927,7 +926,7 @@ BSErr:
         End If
 
         On Error GoTo f0:
-        Dim ldg As Integer, lpF As String, ldF As String, lcom As String
+        Dim ldg As Integer, lpF As String
 
         ' The first three characters of VB32DE_POS.sFilePDF are passed as the working directory.
         ' Shorter text raises and lands in the handler, which returns False.
@@ -1048,7 +1047,7 @@ f0:
         Const INTERNET_FLAG_KEEP_CONNECTION As Integer = &H400000
 
         Dim InternetHandle  As Integer, fURLHandle  As Integer
-        Dim Url_Flags  As Integer, FindConArr() As String
+        Dim Url_Flags  As Integer
 
         ' DoEvents lets the form repaint before the synchronous WinINet calls below.
         Application.DoEvents()
