@@ -1726,9 +1726,9 @@ L0:
         Dim myLenF As Integer, fSNR As Integer
         myLenF = FileLen(sLogoFilePS)
         Dim im2Str As String = Space(myLenF), MyString As String, MyEndString As String
-        Dim k1, k2, k3, k6 As Integer, H0, L0 As Integer, scale1, scale2, scale3 As Double, k7, k8, k9 As Integer
-        Dim sMyWH, BndBxY, sNewBndBox, lByTxt1, lByTxt2, sFractY2 As String
-        Dim sFractX2, sWdth2, sHght2 As String
+        Dim k1, k2, k3, k6 As Integer, H0, W0 As Integer, scale1, scale2, scale3 As Double, k7, k8, k9 As Integer
+        Dim sMyWH, sScaledH, sNewBndBox, lByTxt1, sScaledW, sFractY2 As String
+        Dim sFractX2, sLeftX, sBottomY As String
         fSNR = FreeFile()
         FileOpen(fSNR, sLogoFilePS, OpenMode.Binary)
         FileGet(fSNR, im2Str)
@@ -1750,7 +1750,7 @@ L0:
         k3 = InStr(sNewBndBox, MyString)
         k6 = InStr(k3, sNewBndBox, MyEndString)
         ' Image width and height in samples are read with CShort, so they must fit in 16 bits.
-        L0 = CShort(Trim(Mid(sNewBndBox, k3 + Len(MyString), k6 - k3 - Len(MyString))))
+        W0 = CShort(Trim(Mid(sNewBndBox, k3 + Len(MyString), k6 - k3 - Len(MyString))))
         If bDebugCLS Then
         End If
         MyString = "/Height" : MyEndString = vbLf
@@ -1763,7 +1763,7 @@ L0:
         If bDebugCLS Then
         End If
         scale1 = k9 / H0
-        scale2 = k8 / L0
+        scale2 = k8 / W0
         ' Taking the smaller ratio keeps both sides inside the box. Example: a 200×100 box and an
         ' 800×200 image give ratios 0.5 and 0.25, so 0.25 and a 200×50 result.
         If scale1 < scale2 Then
@@ -1771,7 +1771,7 @@ L0:
         Else
             scale3 = scale2
         End If
-        k8 = Int(scale3 * L0)
+        k8 = Int(scale3 * W0)
         k9 = Int(scale3 * H0)
         If bDebugCLS Then
         End If
@@ -1779,17 +1779,17 @@ L0:
         sFractX2 = CStr(scale3)
         sFractX2 = Replace(sFractX2, ",", ".")
         sFractY2 = sFractX2
-        sHght2 = CStr(kTop - k9)
+        sBottomY = CStr(kTop - k9)
         If bPortrait Then
             ' This left edge centres the scaled width on the page. For the example, (595 − 200)/2
             ' = 197.5.
-            sWdth2 = CStr(CShort(pWidthPortrait - scale3 * L0) / 2)
+            sLeftX = CStr(CShort(pWidthPortrait - scale3 * W0) / 2)
         Else
-            sWdth2 = CStr(CShort(pWidthLandscape - scale3 * L0) / 2)
+            sLeftX = CStr(CShort(pWidthLandscape - scale3 * W0) / 2)
         End If
-        sHght2 = Replace(sHght2, ",", ".") : sWdth2 = Replace(sWdth2, ",", ".")
-        BndBxY = CStr(CShort(H0 * scale3))
-        lByTxt2 = CStr(CShort(L0 * scale3))
+        sBottomY = Replace(sBottomY, ",", ".") : sLeftX = Replace(sLeftX, ",", ".")
+        sScaledH = CStr(CShort(H0 * scale3))
+        sScaledW = CStr(CShort(W0 * scale3))
         If bDebugCLS Then
         End If
         ' The translate arguments are the text from the preceding line break up to the word
@@ -1803,7 +1803,7 @@ L0:
         sMyWH = Trim(Mid(sNewBndBox, k1 + Len(MyString), k2 - k1 - Len(MyString)))
         If bDebugCLS Then
         End If
-        sNewBndBox = Replace(sNewBndBox, sMyWH, sWdth2 & " " & sHght2)
+        sNewBndBox = Replace(sNewBndBox, sMyWH, sLeftX & " " & sBottomY)
         If bDebugCLS Then
         End If
         MyString = vbLf : MyEndString = "scale"
@@ -1812,7 +1812,7 @@ L0:
         sMyWH = Trim(Mid(sNewBndBox, k1 + Len(MyString), k2 - k1 - Len(MyString)))
         If bDebugCLS Then
         End If
-        sNewBndBox = Replace(sNewBndBox, sMyWH, lByTxt2 & " " & BndBxY)
+        sNewBndBox = Replace(sNewBndBox, sMyWH, sScaledW & " " & sScaledH)
         If bDebugCLS Then
         End If
         ' Removing showpage stops the embedded logo from ending the page. In debug mode the file

@@ -92,13 +92,13 @@ SplitCommandParametersEr:
     ''' </summary>
     Public Function addQuotesAtBE(ByRef sIn As String, ByRef bAddQuote As Boolean) As String
         Dim sTemp As String
-        Static bboo As Boolean
-        If Not bboo Then
+        Static bNag As Boolean
+        If Not bNag Then
             MsgBox("Do not use this function" & vbCrLf & vbCrLf & _
                 "'addQuotesAtBE' in new projects or recompiled " & vbCrLf & _
             "projects. Substitute by 'addquotes'" & vbCrLf & vbCrLf & _
             "Called from:" & vbCrLf & myRoutine, MsgBoxStyle.Critical, "VELTAZO advice")
-            bboo = True
+            bNag = True
         End If
         sTemp = sIn
         ' This removes every quote in the string, not only those at the ends.
@@ -117,13 +117,13 @@ SplitCommandParametersEr:
     ''' </summary>
     Public Function addQuotesIfNeeded(ByRef sIn As String) As String
         Dim sTemp As String, bAddQuote As Object
-        Static bboo As Boolean
-        If Not bboo Then
+        Static bNag As Boolean
+        If Not bNag Then
             MsgBox("Do not use this funcction" & vbCrLf & vbCrLf & _
                 "'addQuotesIfNeeded' in new projects or recompiled " & vbCrLf & _
             "projects. Substitute by 'addquotes'" & vbCrLf & vbCrLf & _
             "Called from:" & vbCrLf & myRoutine, MsgBoxStyle.Critical, "VELTAZO advice")
-            bboo = True
+            bNag = True
         End If
         sTemp = sIn
         ' The blank test runs before quotes are removed and before Trim, so " a" still comes back
@@ -810,29 +810,29 @@ BSErr:
 
         On Error GoTo 0
 
-        Dim v1 As Single, v2 As Single
-        Dim v3 As Single, v4 As Single
+        Dim dScale As Single, iLeftPos As Single
+        Dim iEndPos As Single, iTopPos As Single
         ' Randomize seeds from the timer, so each call gives a different offset.
         Call Randomize()
-        ' v1 lies in 0.5 to 1.5, so the form shifts up to a quarter of its width either side of
-        ' centre. For example, screen 1920 and form 800 give 560 at v1 = 1, 360 at 1.5 and 760 at
-        ' 0.5.
-        v1 = 1.0# + ((Rnd(3.0#) - 0.5) * (1))
-        v2 = (((15 * System.Windows.Forms.Screen.PrimaryScreen.Bounds.Width) - (v1 * 15.0 * frmCenter.Width)) / 2.0)
-        v3 = (v2 + (15 * frmCenter.Width))
-        If (v3 > (15 * System.Windows.Forms.Screen.PrimaryScreen.Bounds.Width)) Then v2 = (15 * System.Windows.Forms.Screen.PrimaryScreen.Bounds.Width) - (15.0 * frmCenter.Width)
+        ' dScale lies in 0.5 to 1.5, so the form shifts up to a quarter of its width either side
+        ' of centre. For example, screen 1920 and form 800 give 560 at dScale = 1, 360 at 1.5 and
+        ' 760 at 0.5.
+        dScale = 1.0# + ((Rnd(3.0#) - 0.5) * (1))
+        iLeftPos = (((15 * System.Windows.Forms.Screen.PrimaryScreen.Bounds.Width) - (dScale * 15.0 * frmCenter.Width)) / 2.0)
+        iEndPos = (iLeftPos + (15 * frmCenter.Width))
+        If (iEndPos > (15 * System.Windows.Forms.Screen.PrimaryScreen.Bounds.Width)) Then iLeftPos = (15 * System.Windows.Forms.Screen.PrimaryScreen.Bounds.Width) - (15.0 * frmCenter.Width)
 
 
-        v1 = 1.0# + ((Rnd(3.0#) - 0.5) * (1))
-        v4 = (((15 * System.Windows.Forms.Screen.PrimaryScreen.Bounds.Height) - (v1 * 15.0 * frmCenter.Height)) / 2.0)
-        v3 = (v4 + (15 * frmCenter.Height))
-        If (v3 > (15 * System.Windows.Forms.Screen.PrimaryScreen.Bounds.Height)) Then v4 = (15 * System.Windows.Forms.Screen.PrimaryScreen.Bounds.Height) - (15 * frmCenter.Height)
+        dScale = 1.0# + ((Rnd(3.0#) - 0.5) * (1))
+        iTopPos = (((15 * System.Windows.Forms.Screen.PrimaryScreen.Bounds.Height) - (dScale * 15.0 * frmCenter.Height)) / 2.0)
+        iEndPos = (iTopPos + (15 * frmCenter.Height))
+        If (iEndPos > (15 * System.Windows.Forms.Screen.PrimaryScreen.Bounds.Height)) Then iTopPos = (15 * System.Windows.Forms.Screen.PrimaryScreen.Bounds.Height) - (15 * frmCenter.Height)
 
         'if the form is moved offscreen... no primary screen yet???
-        If v2 < 0 Then v2 = 0
-        If v4 < 0 Then v4 = 0
+        If iLeftPos < 0 Then iLeftPos = 0
+        If iTopPos < 0 Then iTopPos = 0
         ' sets the new position
-        frmCenter.SetBounds(v2 / 15, v4 / 15, 0, 0, System.Windows.Forms.BoundsSpecified.X Or System.Windows.Forms.BoundsSpecified.Y)
+        frmCenter.SetBounds(iLeftPos / 15, iTopPos / 15, 0, 0, System.Windows.Forms.BoundsSpecified.X Or System.Windows.Forms.BoundsSpecified.Y)
         Return (True)
 
     End Function
@@ -840,7 +840,7 @@ BSErr:
     Public Function myGetDataToEnd(ByRef searchedString As String, ByRef searchFor As String, _
                   ByRef endString As String, Optional ByRef bKeepCase As Boolean = False) As String
         Dim p As Integer, p1 As Integer, p2 As Integer
-        Dim v1 As String, v2 As String, v3 As String
+        Dim sSearched As String, sSearchFor As String, sEnd As String
 
         On Error GoTo 0
 
@@ -849,34 +849,34 @@ BSErr:
         ' Without bKeepCase all three strings are lowered, so the returned text is lowercase too.
         ' For example, ("Name=Bob;", "name=", ";") gives "bob".
         If bKeepCase Then
-            v1 = searchedString
-            v2 = searchFor
-            v3 = endString
+            sSearched = searchedString
+            sSearchFor = searchFor
+            sEnd = endString
         Else
             ' must be case insensitive
-            v1 = LCase(searchedString)
-            v2 = LCase(searchFor)
-            v3 = LCase(endString)
+            sSearched = LCase(searchedString)
+            sSearchFor = LCase(searchFor)
+            sEnd = LCase(endString)
         End If
 
 
         myGetDataToEnd = ""
-        p = Len(v1)
+        p = Len(sSearched)
 
-        p1 = Len(v2)
-        p2 = Len(v3)
+        p1 = Len(sSearchFor)
+        p2 = Len(sEnd)
         ' find point in form
         If p = 0 Then Return (myGetDataToEnd)
         If p1 = 0 Then Return (myGetDataToEnd)
         If p2 = 0 Then Return (myGetDataToEnd)
 
         p2 = 1
-        p = InStr(p2, v1, v2)
+        p = InStr(p2, sSearched, sSearchFor)
         If p = 0 Then Return (myGetDataToEnd)
         ' The end marker is looked for only after the start of the first match of searchFor.
-        p2 = InStr(p + 1, v1, v3)
+        p2 = InStr(p + 1, sSearched, sEnd)
         If p2 = 0 Then Return (myGetDataToEnd)
-        Return (Mid(v1, p + p1, p2 - p - p1))
+        Return (Mid(sSearched, p + p1, p2 - p - p1))
     End Function
 
     ''' <summary>
