@@ -44,7 +44,7 @@ Public Module VB32DE_POS
     Public Function splitBOScommandParameters(ByRef sCmd As String) As Boolean
         ' sample:
         ' "Option=Standard Event=Örebro Sports Hall 23/25 Oct 2015 Session=afternoon BOS=C:\FrontPrint\Data\handPrints"
-        Dim iPof, myLength As Integer
+        Dim iPof As Integer
         Dim iPevEn As Integer
         Dim iPeSess As Integer
         Dim iPeBOS As Integer
@@ -66,7 +66,6 @@ Public Module VB32DE_POS
         bHandPrintUser = False
         bTheHandPrintTextOption = False
         bFrontKGBhandPrint = False
-        myLength = 0
         sWork = String.Empty
 
         On Error GoTo 0

@@ -307,7 +307,7 @@ Public Class postscript_32_deals
             VB32DE_POS.iMaxSD = 0
 
             ' With a DLM file, the start list holds only "1".
-            cboStartDeal.Items.Insert(0, CStr(1))
+            cboStartDeal.Items.Insert(0, "1")
             ' These six starts are all 1 mod 16, the only ones for which dealer and vulnerability
             ' printed from board 1 stay correct. The warning does not stop loading.
             If Not (VB32DE_POS.iFirstDLM = 1 Or VB32DE_POS.iFirstDLM = 17 Or VB32DE_POS.iFirstDLM =
@@ -1104,7 +1104,7 @@ Public Class postscript_32_deals
 
 
             iDealNo = iDealNo + 4
-            y_off = k_pno * 4.0F * VB32DE_POS.Ys
+            y_off = k_pno * 4 * VB32DE_POS.Ys
 
             myOK = MyMoveToPoint(loc_left_x_2, loc_y_center + y_off, myHdl)
             ' Group labels count boards modulo 32. iDealNo here is start - 1 + 4*k_pno, so with
@@ -1139,7 +1139,7 @@ Public Class postscript_32_deals
         loc_y_center = (loc_y_start + loc_y_add) / 2.0
 
         For k_pno = 0 To VB32DE_POS.myAmount / 4 - 1
-            y_off = k_pno * 4.0F * VB32DE_POS.Ys
+            y_off = k_pno * 4 * VB32DE_POS.Ys
 
             myOK = MyMoveToPoint(x_abcd,
                                       loc_y_start + y_off, myHdl)

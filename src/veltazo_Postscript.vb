@@ -137,7 +137,7 @@ Public Module veltazo_Postscript
     ''' turned into text and a decimal comma becomes a period.
     ''' </summary>
     Public Function JANNElogoFirstversion(ByRef iNp As JANmodel, ByRef ihdlJA As Integer) As Integer
-        Dim strC As String, iPos, ii As Integer
+        Dim strC As String, iPos As Integer
         Dim sToPS As String = ""
         bEz.newPath = False : lnP.newPath = False
         lnP.lW = 0.0001 : bEz.lW = 0.0001
@@ -148,7 +148,6 @@ Public Module veltazo_Postscript
         iPos = InStr(strC, ",")
         If iPos > 0 Then Mid(strC, iPos, 1) = "."
         sToPS = "newpath " & vbCrLf
-        ii = ihdlJA
         bEz.X1 = iNp.x_left + 42.5 * iNp.He / 140
         bEz.Y1 = iNp.y_bott + 100 * iNp.He / 140
         lnP.X1 = bEz.X1 : lnP.Y1 = bEz.Y1
@@ -235,7 +234,7 @@ Public Module veltazo_Postscript
     ''' factor of 0.02, so the 30-unit arcs get a 0.6 cm radius.
     ''' </summary>
     Public Function JANNElogo(ByRef iNp As JANmodel, ByRef ihdlJA As Integer) As Integer
-        Dim strC As String, ii As Integer
+        Dim strC As String
         Dim bColor As Boolean
         Dim sToPS As String = ""
         bEz.newPath = False : lnP.newPath = False
@@ -283,7 +282,6 @@ Public Module veltazo_Postscript
         ' gsave.
         PrintLine(myHdl, sToPS)
         sToPS = "newpath " & vbCrLf
-        ii = ihdlJA
         If iNp.rot <> 0 Then
             bEz.X1 = 0 : bEz.Y1 = 0
         Else
@@ -952,14 +950,13 @@ L0:
     ''' </summary>
     Public Function myWriteR(ByRef mT As TextModel, Optional ByRef iHdl As Integer = 0) As Integer
         Dim strX, strY, mText, strF As String
-        Dim strW, strR As String
+        Dim strW As String
         Dim Savem As String
         Savem = myRoutine
         myRoutine = "mywriteR"
         mText = mT.mTxt
         strX = cmTostring(mT.mXX, True) : strY = cmTostring(mT.mYY, mT.bFromBottom)
         strW = cmTostring(mT.lW, True) : strF = cmTostring(mT.Size, True)
-        strR = Trim(CStr(mT.rot))
         bgStr = setLineWidth(toPrgP(strW))
         If mtOld.bolD = mT.bolD And mtOld.Size = mT.Size And mtOld.Type = mT.Type Then
             'no font change
@@ -1727,7 +1724,7 @@ L0:
         myLenF = FileLen(sLogoFilePS)
         Dim im2Str As String = Space(myLenF), MyString As String, MyEndString As String
         Dim k1, k2, k3, k6 As Integer, H0, W0 As Integer, scale1, scale2, scale3 As Double, k7, k8, k9 As Integer
-        Dim sMyWH, sScaledH, sNewBndBox, lByTxt1, sScaledW, sFractY2 As String
+        Dim sMyWH, sScaledH, sNewBndBox, lByTxt1, sScaledW As String
         Dim sFractX2, sLeftX, sBottomY As String
         fSNR = FreeFile()
         FileOpen(fSNR, sLogoFilePS, OpenMode.Binary)
@@ -1778,7 +1775,6 @@ L0:
         scale3 = Int(scale3 * 10000) / 10000
         sFractX2 = CStr(scale3)
         sFractX2 = Replace(sFractX2, ",", ".")
-        sFractY2 = sFractX2
         sBottomY = CStr(kTop - k9)
         If bPortrait Then
             ' This left edge centres the scaled width on the page. For the example, (595 − 200)/2

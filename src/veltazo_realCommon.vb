@@ -1082,8 +1082,6 @@ f0:
 
     Public Function fGetHelp(ByRef sInternetAddress As String, ByRef sLocalFile As String) As Boolean
         Dim sTempW As String, sTempL As String
-        Dim bSuccess As Boolean
-        bSuccess = False
 
 
         On Error GoTo frr1
