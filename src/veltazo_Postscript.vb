@@ -1089,10 +1089,6 @@ L0:
         Else
             mtOld.bolD = mT.bolD : mtOld.Size = mT.Size : mtOld.Type = mT.Type
             bgStr = bgStr & myMakeFonts(mT.Type, strF, mT.bolD)
-            If bDebugMW Then
-            End If
-            If bDebugMW Then
-            End If
         End If
         For ii = LBound(mArray) To UBound(mArray)
             newY = mT.mYY + ii * mT.Size
@@ -1638,33 +1634,18 @@ L0:
             fReadImageCode = ""
             Exit Function
         End If
-        If bDebugRIC Then
-
-        End If
         Dim myLenF As Integer, fNR As Integer, startI As Integer, stopI As Integer
         myLenF = FileLen(sLogoFilePS)
-        If bDebugRIC Then
-
-        End If
         Dim imStr As String = Space(myLenF), MyString As String, MyEndString As String, iLen As Integer
         fNR = FreeFile()
-        If bDebugRIC Then
-
-        End If
         FileOpen(fNR, sLogoFilePS, OpenMode.Binary)
         FileGet(fNR, imStr)
         FileClose(fNR)
         MyString = "/languagelevel" ' next line
         MyEndString = "%%EOF"
         startI = InStr(imStr, MyString)
-        If bDebugRIC Then
-
-        End If
         stopI = InStr(startI, imStr, MyEndString)
         If stopI <> 0 Then
-            If bDebugRIC Then
-
-            End If
             fReadImageCode = Trim(Mid(imStr, startI, stopI - startI))
             ' Trim removes only spaces, so a trailing LF and then a CR are cut separately.
             If Right(fReadImageCode, 1) = Chr(10) Then
@@ -1675,16 +1656,7 @@ L0:
                 iLen = Len(fReadImageCode)
                 fReadImageCode = Left(fReadImageCode, iLen - 1)
             End If
-            If bDebugRIC Then
-
-            End If
-            If bDebugRIC Then
-
-            End If
         Else
-            If bDebugRIC Then
-
-            End If
             fReadImageCode = ""
         End If
         myRoutine = "fReadImagecode succcessfully to end"
@@ -1748,17 +1720,11 @@ L0:
         k6 = InStr(k3, sNewBndBox, MyEndString)
         ' Image width and height in samples are read with CShort, so they must fit in 16 bits.
         W0 = CShort(Trim(Mid(sNewBndBox, k3 + Len(MyString), k6 - k3 - Len(MyString))))
-        If bDebugCLS Then
-        End If
         MyString = "/Height" : MyEndString = vbLf
         k3 = InStr(sNewBndBox, MyString)
         k6 = InStr(k3, sNewBndBox, MyEndString)
         H0 = CShort(Trim(Mid(sNewBndBox, k3 + Len(MyString), k6 - k3 - Len(MyString))))
-        If bDebugCLS Then
-        End If
         k8 = CShort(Math.Abs(jRight - iLeft)) : k9 = CShort(Math.Abs(kTop - nBottom))
-        If bDebugCLS Then
-        End If
         scale1 = k9 / H0
         scale2 = k8 / W0
         ' Taking the smaller ratio keeps both sides inside the box. Example: a 200×100 box and an
@@ -1770,8 +1736,6 @@ L0:
         End If
         k8 = Int(scale3 * W0)
         k9 = Int(scale3 * H0)
-        If bDebugCLS Then
-        End If
         scale3 = Int(scale3 * 10000) / 10000
         sFractX2 = CStr(scale3)
         sFractX2 = Replace(sFractX2, ",", ".")
@@ -1786,31 +1750,19 @@ L0:
         sBottomY = Replace(sBottomY, ",", ".") : sLeftX = Replace(sLeftX, ",", ".")
         sScaledH = CStr(CShort(H0 * scale3))
         sScaledW = CStr(CShort(W0 * scale3))
-        If bDebugCLS Then
-        End If
         ' The translate arguments are the text from the preceding line break up to the word
         ' translate. scale is then searched for after that point.
         MyString = vbLf : MyEndString = "translate"
         k2 = InStr(sNewBndBox, MyEndString)
         k1 = InStrRev(sNewBndBox, MyString, k2)
         k7 = k2
-        If bDebugCLS Then
-        End If
         sMyWH = Trim(Mid(sNewBndBox, k1 + Len(MyString), k2 - k1 - Len(MyString)))
-        If bDebugCLS Then
-        End If
         sNewBndBox = Replace(sNewBndBox, sMyWH, sLeftX & " " & sBottomY)
-        If bDebugCLS Then
-        End If
         MyString = vbLf : MyEndString = "scale"
         k2 = InStr(k7, sNewBndBox, MyEndString)
         k1 = InStrRev(sNewBndBox, MyString, k2)
         sMyWH = Trim(Mid(sNewBndBox, k1 + Len(MyString), k2 - k1 - Len(MyString)))
-        If bDebugCLS Then
-        End If
         sNewBndBox = Replace(sNewBndBox, sMyWH, sScaledW & " " & sScaledH)
-        If bDebugCLS Then
-        End If
         ' Removing showpage stops the embedded logo from ending the page. In debug mode the file
         ' stays printable on its own.
         If Not bDebugCLS Then

@@ -911,7 +911,6 @@ BSErr:
         Catch ex As Exception
 
             fLaunchAssociatedFile = False
-        Finally
         End Try
 
     End Function
@@ -922,8 +921,6 @@ BSErr:
 
         ' With bExit the call returns True without launching anything.
         If bExit Then Return True
-        If bdbg Then
-        End If
 
         On Error GoTo f0:
         Dim ldg As Integer, lpF As String
@@ -931,14 +928,8 @@ BSErr:
         ' The first three characters of VB32DE_POS.sFilePDF are passed as the working directory.
         ' Shorter text raises and lands in the handler, which returns False.
         lpF = VB32DE_POS.sFilePDF.Substring(0, 3)
-        If bdbg Then
-        End If
         f1 = GetDesktopWindow()
-        If bdbg Then
-        End If
         ldg = ShellExecute(f1, "Open", fName, "", lpF, SW_SHOWNORMAL)
-        If bdbg Then
-        End If
         ' ShellExecute returns a value below 32 on failure, and fLaunchErrorCodes shows the
         ' reason.
         If ldg < 32 Then
