@@ -484,7 +484,6 @@ Public Class postscript_32_deals
         Dim k_pno As Int32
         Dim k As Int32
         Dim k_tick As Int32
-        Dim iPos As Int32
 
         Dim myOff As Double
         Dim loc_top_y As Double
@@ -658,25 +657,12 @@ Public Class postscript_32_deals
 
         End If
 
-        ' PostScript line widths. Fix truncates, so these give 1.8, 1.3 and 0.6. VB6.Format
-        ' follows the current culture and may write a decimal comma, which PostScript would not
-        ' read as one number, so any comma becomes a period. myS is used for wide lines and
+        ' PostScript line widths of 0.065, 0.045 and 0.02 cm in points, which cmTostring gives as
+        ' 1.8, 1.3 and 0.6 with a period whatever the culture. myS is used for wide lines and
         ' myThinS for thin ones; myMidS goes to the group boxes below.
-        myS = VB6.Format((0.1 * (Fix(0.5 + 0.065 * 720 / InchInCm))), "#0.0")
-        iPos = InStr(myS, ",")
-        If iPos > 0 Then
-            Mid(myS, iPos, 1) = "."
-        End If
-        myMidS = VB6.Format((0.1 * (Fix(0.5 + 0.045 * 720 / InchInCm))), "#0.0")
-        iPos = InStr(myMidS, ",")
-        If iPos > 0 Then
-            Mid(myMidS, iPos, 1) = "."
-        End If
-        myThinS = VB6.Format((0.1 * (Fix(0.5 + 0.02 * 720 / InchInCm))), "#0.0")
-        iPos = InStr(myThinS, ",")
-        If iPos > 0 Then
-            Mid(myThinS, iPos, 1) = "."
-        End If
+        myS = cmTostring(0.065, True)
+        myMidS = cmTostring(0.045, True)
+        myThinS = cmTostring(0.02, True)
 
         PrintLine(myHdl, "%wide lines horisontally")
 
